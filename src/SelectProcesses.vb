@@ -1,0 +1,115 @@
+Imports System.Data.SqlClient
+Imports System.DirectoryServices
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Management
+Imports System.Net.Mail
+Imports System.Security.Permissions
+Imports System.Threading.Thread
+Imports System.ServiceProcess
+Imports Microsoft.Win32
+Public Class SelectProcesses
+
+    Dim SelectedProcess As ServiceProcess.ServiceController
+
+    Private Sub SelectProcesses_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        Form1.SetWindowTheme(LV_SelectProcess.Handle, "explorer", Nothing)
+
+        LV_SelectProcess.DoubleBufferedPublic = True
+        LV_SelectProcess.Items.Clear()
+        TB_ProcessName.Clear()
+        Dim processes() As Process = Process.GetProcesses()
+        Dim uniqueProcessNames As New List(Of String)
+        ' Duplicate check for instanced processes
+        For Each tmpprocess As Process In processes
+            If Not uniqueProcessNames.Contains(tmpprocess.ProcessName) Then
+                uniqueProcessNames.Add(tmpprocess.ProcessName)
+                ' ProcessName has no extension; ".exe" is appended because the registry keys are
+                ' named by image file name.
+                LV_SelectProcess.Items.Add(tmpprocess.ProcessName & ".exe", 15)
+            End If
+        Next
+        LV_SelectProcess.Sorting = SortOrder.Ascending
+        btn_SelectProcessAdd.Enabled = False
+        CB_IncludePageHeap.Checked = True
+    End Sub
+
+    Private Sub LV_SelectProcess_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV_SelectProcess.SelectedIndexChanged
+        ' The event also fires on deselection, when nothing is selected.
+        If LV_SelectProcess.SelectedItems.Count > 0 Then
+            TB_ProcessName.Text = LV_SelectProcess.SelectedItems(0).Text
+        End If
+    End Sub
+
+
+    Private Sub TB_ProcessName_TextChanged(sender As Object, e As EventArgs) Handles TB_ProcessName.TextChanged
+        UpdateUIForSelectedProcess()
+    End Sub
+
+    Private Sub UpdateUIForSelectedProcess()
+        If TB_ProcessName.Text.Trim() <> "" Then
+            btn_SelectProcessAdd.Enabled = True
+        Else
+            btn_SelectProcessAdd.Enabled = False
+        End If
+    End Sub
+
+    Private Sub btn_SelectProcessAdd_Click(sender As Object, e As EventArgs) Handles btn_SelectProcessAdd.Click
+        Try
+
+            If Form1.LV_Processes.Items.Count > 0 Then
+                ' This is a prefix search, so an existing entry that merely begins with the typed
+                ' name also blocks the add.
+                If Form1.LV_Processes.FindItemWithText(TB_ProcessName.Text.Trim(), False, 0, True) IsNot Nothing Then
+                    MsgBox(TB_ProcessName.Text.Trim() & " has already been added.", 64 + 0)
+                    Exit Sub
+                End If
+            End If
+
+            Dim lvi As New ListViewItem(TB_ProcessName.Text.Trim(), 15)
+            ' The entry is added before the registry writes, so if a write fails it stays in the
+            ' list and the form stays open.
+            Form1.LV_Processes.Items.Add(lvi)
+
+            'Configure Crash Dump
+            Dim Registry64Bit As RegistryKey
+            ' The 64-bit view is opened explicitly so a 32-bit build does not write under
+            ' WOW6432Node.
+            Registry64Bit = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
+
+            Dim RegistryKey64Bit As RegistryKey = Registry64Bit.OpenSubKey("SOFTWARE\Microsoft\Windows\Windows Error Reporting\", True)
+            Dim LocalDumpsBit As RegistryKey = RegistryKey64Bit.CreateSubKey("LocalDumps\" & TB_ProcessName.Text.Trim())
+            LocalDumpsBit.SetValue("DumpCount", "10", RegistryValueKind.DWord)
+            ' DumpType 2 asks Windows Error Reporting for full dumps, and DumpCount 10 keeps at
+            ' most ten of them.
+            LocalDumpsBit.SetValue("DumpType", "2", RegistryValueKind.DWord)
+
+            LocalDumpsBit.Close()
+
+            If CB_IncludePageHeap.Checked = True Then
+                lvi.SubItems.Add("Yes")
+
+                Dim PageHeap64Bit As RegistryKey = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64).OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Image File Execution Options\", True)
+                Dim NSLookup As RegistryKey = PageHeap64Bit.CreateSubKey(TB_ProcessName.Text.Trim())
+                ' 33554432 is 0x02000000, the GlobalFlag bit that turns on page heap; Windows
+                ' reads these values only at process start, hence the restart prompt.
+                NSLookup.SetValue("GlobalFlag", "33554432", RegistryValueKind.DWord)
+                NSLookup.SetValue("PageHeapFlags", "3", RegistryValueKind.DWord)
+                NSLookup.Close()
+
+                MsgBox("Please restart " & TB_ProcessName.Text.Trim() & " to enable Page Heap verification.", 64 + 0, "Restart Required")
+            Else
+                lvi.SubItems.Add("No")
+            End If
+
+            Me.Close()
+        Catch ex As Exception
+            MsgBox(ErrorToString(), 16, "Error")
+        End Try
+    End Sub
+
+    Private Sub btn_SelectServiceCancel_Click(sender As Object, e As EventArgs) Handles btn_SelectServiceCancel.Click
+        Me.Close()
+    End Sub
+End Class
