@@ -326,7 +326,7 @@ Module CreateReport
                         ' written.
                         If filter_DalroToProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/6.png" & Chr(34) & "> "
-                        ElseIf filter_ezeepProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
+                        ElseIf filter_dalrotiaProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/4.png" & Chr(34) & "> "
                         ElseIf filter_VMwareProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/7.png" & Chr(34) & "> "

@@ -7,6 +7,15 @@ Module Logging
 
     Dim regKeyExist As RegistryKey
     Public TPKey As RegistryKey
+    ''' <summary>
+    ''' Positions of the product icons in Form1.ImageList, used by the Installed Products list.
+    ''' </summary>
+    Public Enum SoftwareListImageIndex
+        errorcross = 1
+        ezeepicon = 4
+        tpdefault = 6
+        vmwareverticon = 7
+    End Enum
 
 
     ''' <summary>
