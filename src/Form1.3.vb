@@ -330,6 +330,51 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Delegate Sub EnumServicesDelegate()
+    Private Delegate Sub GetEzeepConfigurationDelegate()
+
+    ''' <summary>
+    ''' Marshals to the UI thread, because GetEzeepConfiguration adds the ezeep Blue tab.
+    ''' </summary>
+    Public Sub GetEzeepConfigurationInvoke()
+        If InvokeRequired Then
+            Invoke(New GetEzeepConfigurationDelegate(AddressOf GetEzeepConfiguration))
+        Else
+            GetEzeepConfiguration()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' With an ezeep component installed, the ezeep Blue tab shows the connector's account server
+    ''' and whether it answers, and the claims of its access token (HKLM\SOFTWARE\ezeep). The
+    ''' token's middle part is base64url coded JSON whose commas separate the claims.
+    ''' </summary>
+    Private Sub GetEzeepConfiguration()
+        If Not (IsEZPPrintAppInstalled Or IsEZPConnectorInstalled Or IsEZPConnectorPSInstalled) Then Exit Sub
+        If Not TabControl1.TabPages.Contains(ezeepBlueTab) Then TabControl1.TabPages.Add(ezeepBlueTab)
+        Try
+            Dim ezeepKey As Microsoft.Win32.RegistryKey = RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\ezeep", False)
+            Label_ezeepAccAddressValue.Text = ezeepKey.GetValue("AccountUrl", Label_ezeepAccAddressValue.Text)
+            Dim Payload As String = CStr(ezeepKey.GetValue("AccessToken", "")).Split("."c)(1).Replace("-"c, "+"c).Replace("_"c, "/"c)
+            Payload = Payload.PadRight(Payload.Length + (4 - Payload.Length Mod 4) Mod 4, "="c)
+            DecodedAccessToken = System.Text.Encoding.UTF8.GetString(Convert.FromBase64String(Payload))
+            RTB_ezeepConf.Text = DecodedAccessToken.Replace(",", vbNewLine)
+            Label_ezpUserGUIDValue.Text = Regex.Match(DecodedAccessToken, """user_guid""\s*:\s*""([^""]*)""").Groups(1).Value
+            Label_ezpOUGUIDValue.Text = Regex.Match(DecodedAccessToken, """organization_guid""\s*:\s*""([^""]*)""").Groups(1).Value
+        Catch ex As Exception
+            DecodedAccessToken = ""
+            RTB_ezeepConf.Text = "Error: [GetEzeepConfiguration] " & ex.Message
+        End Try
+        ezeepUrlAvailable = UrlValidator.IsUrlValid(Label_ezeepAccAddressValue.Text)
+        Label_ezeepStatusValue.Text = If(ezeepUrlAvailable, "Available", "Not available")
+        PB_ezeepStatus.Image = ImageList.Images.Item(If(ezeepUrlAvailable, 16, 17))
+    End Sub
+
+    Private Sub btn_ShowTPPorts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ShowTPPorts.Click
+        TPPorts.GetTPPorts()
+        ShowTPPorts.Show()
+    End Sub
+
     ''' <summary>
     ''' Lists the matching Windows services and records their install flags, image paths and some
     ''' start states in Software and in this form's fields.

@@ -1,13 +1,16 @@
 #!/bin/bash
 # Starts RenroNo under Mono with its stand-ins (non-Windows): the baseline machine (a working copy
 # in $RENRONO_MACHINE, default /tmp/renrono-machine; delete it to start afresh, or name another),
-# the License Server directory and the host programs in stubs/bin. Arguments go to the program
+# the License Server directory (slapd on 127.0.0.1:3890, LDAPPort in the registry) and the host programs in stubs/bin. Arguments go to the program
 # (Logging, User-Mode or Licenses select that tab).
 set -e
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
 MACHINE="${RENRONO_MACHINE:-/tmp/renrono-machine}"
 dotnet build "$ROOT/src/RenroNo.vbproj" -nologo -v q
 bash "$ROOT/stubs/machine/setup.sh" "$MACHINE"
+bash "$ROOT/stubs/ldap/start-ldap.sh" --stop "$MACHINE/ldap" 2>/dev/null || true
+[ -e "$MACHINE/ldap" ] || bash "$ROOT/stubs/ldap/start-ldap.sh" --generate-users > "$MACHINE/users.ldif"
+bash "$ROOT/stubs/ldap/start-ldap.sh" --ldif "$MACHINE/users.ldif" "$MACHINE/ldap" 3890 >/dev/null
 cd "$ROOT/src/bin/Debug/net48"
 mapfile -t VARS < "$MACHINE/env"
 exec env "${VARS[@]}" PATH="$ROOT/stubs/bin:$PATH" mono RenroNo.exe "$@"

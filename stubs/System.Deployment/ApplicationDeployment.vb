@@ -25,10 +25,25 @@ Namespace System.Deployment.Application
             End Get
         End Property
 
+        ''' <summary>
+        ''' Never reached here: CurrentDeployment throws before an instance exists.
+        ''' </summary>
+        Public Function CheckForUpdate() As Boolean
+            Throw New InvalidDeploymentException("Application identity is not set.")
+        End Function
+
+    End Class
+
+    Public Class DeploymentException
+        Inherits SystemException
+
+        Public Sub New(message As String)
+            MyBase.New(message)
+        End Sub
     End Class
 
     Public Class InvalidDeploymentException
-        Inherits SystemException
+        Inherits DeploymentException
 
         Public Sub New(message As String)
             MyBase.New(message)

@@ -76,12 +76,12 @@ Namespace System.DirectoryServices
 
     ''' <summary>The values of one attribute of a DirectoryEntry.</summary>
     Public Class PropertyValueCollection
-        Private ReadOnly _name As String
+        Friend ReadOnly Name As String
         Private ReadOnly _list As New List(Of Object)
         Friend IsChanged As Boolean
 
         Friend Sub New(name As String, values As Object())
-            _name = name
+            Me.Name = name
             _list.AddRange(values)
         End Sub
 
