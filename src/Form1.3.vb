@@ -434,7 +434,7 @@ Partial Public Class Form1
                             Software.IsTPLPDaemonInstalled = True
                             Software.pathTPLPDaemonSvc = ServiceImagePath
                             TPLPDaemonSvcStatus = svc.Status
-                        Case "TPIppGateway"
+                        Case "TPIPPGateway"
                             Software.IsTPIPPGatewayInstalled = True
                             Software.pathTPIPPGatewaySvc = ServiceImagePath
                             TPIPPGatewaySvcStatus = svc.Status
