@@ -10,6 +10,56 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
 
+    Private Sub btn_ShowUsers_Click(sender As Object, e As EventArgs) Handles btn_ShowUsers.Click
+        TPUsers.Show()
+        TPUsers.Activate()
+    End Sub
+
+    Private Sub btn_LSSync_Click(sender As Object, e As EventArgs) Handles btn_LSSync.Click
+        btn_LSSync.Enabled = False
+        TS_ProgressBar.Visible = True
+        bgw_LSSync.RunWorkerAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Writes the keys that the license server hands to the DalroTo engines (those without the
+    ''' local flag) into the licence file, one line per key, and reports a step per key.
+    ''' </summary>
+    Private Sub bgw_LSSync_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgw_LSSync.DoWork
+        bgw_LSSync.ReportProgress(10, "Synchronizing...")
+        Dim Searcher As New ManagementObjectSearcher(Licenses.WMIManagementScopeRemote, New ObjectQuery("SELECT * FROM DalroTo_License WHERE IsLocal = FALSE"))
+        Dim LicenseKeys = Searcher.Get()
+        Dim LicenseFileLines As New List(Of String)
+        For Each License As ManagementObject In LicenseKeys
+            LicenseFileLines.Add(License("LicenseKey") & ";" & License("RegistrationKey") & ";" & License("ActivationKey") & ";" & License("ValidUntil"))
+            bgw_LSSync.ReportProgress(10 + 80 * LicenseFileLines.Count / LicenseKeys.Count, "Synchronizing...")
+        Next
+        System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(Licenses.LicenseFile))
+        System.IO.File.WriteAllLines(Licenses.LicenseFile, LicenseFileLines)
+        bgw_LSSync.ReportProgress(100, "Synchronization completed")
+    End Sub
+
+    Private Sub bgw_LSSync_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgw_LSSync.ProgressChanged
+        TS_ProgressBar.Value = e.ProgressPercentage
+        TS_LabelStatus.Text = e.UserState
+        If e.ProgressPercentage = 100 Then
+            TS_LabelStatus.Image = ImageList.Images.Item(19)
+        Else
+            TS_LabelStatus.Image = ImageList.Images.Item(18)
+        End If
+    End Sub
+
+    Private Sub bgw_LSSync_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgw_LSSync.RunWorkerCompleted
+        TS_ProgressBar.Visible = False
+        TS_ProgressBar.Value = 0
+        btn_LSSync.Enabled = True
+        If e.Error IsNot Nothing Then
+            TS_LabelStatus.Text = "Error: [LSSync] " & e.Error.Message
+            TS_LabelStatus.Image = ImageList.Images.Item(2)
+        End If
+        Licenses.AddLicenseFileTimestamp()
+    End Sub
+
 #Region "Background Worker Completed Sub (Reporting)"
     ''' <summary>
     ''' Runs on the UI thread when the background scan ends. It turns the controls back on, then
