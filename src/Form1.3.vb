@@ -457,4 +457,60 @@ Partial Public Class Form1
 
 #End Region
 
+#Region "User-Mode Dumps"
+    ''' <summary>
+    ''' SelectProcesses writes the registry keys and adds the process's row to LV_Processes itself.
+    ''' </summary>
+    Private Sub btn_AddProcess_Click(sender As Object, e As EventArgs) Handles btn_AddProcess.Click
+        SelectProcesses.ShowDialog(Me)
+    End Sub
+
+    Private Sub LV_Processes_SelectedIndexChanged(sender As Object, e As EventArgs) Handles LV_Processes.SelectedIndexChanged
+        btn_RemoveProcess.Enabled = LV_Processes.SelectedItems.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' Undoes what SelectProcesses wrote for the selected process: its LocalDumps key and the page
+    ''' heap values of its Image File Execution Options key, which may hold other options and stays.
+    ''' </summary>
+    Private Sub btn_RemoveProcess_Click(sender As Object, e As EventArgs) Handles btn_RemoveProcess.Click
+        Try
+            Dim ProcessName As String = LV_Processes.SelectedItems(0).Text
+            Global.RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\Microsoft\Windows\Windows Error Reporting\LocalDumps", True).DeleteSubKeyTree(ProcessName, False)
+            Dim PageHeap = Global.RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Image File Execution Options\" & ProcessName, True)
+            If PageHeap IsNot Nothing Then
+                PageHeap.DeleteValue("GlobalFlag", False)
+                PageHeap.DeleteValue("PageHeapFlags", False)
+                PageHeap.Close()
+            End If
+            LV_Processes.SelectedItems(0).Remove()
+        Catch ex As Exception
+            MsgBox(ErrorToString(), 16, "Error")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The Open File Location menu is offered only while a row is selected.
+    ''' </summary>
+    Private Sub LV_Dumps_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Dumps.MouseUp
+        If LV_Dumps.SelectedItems.Count = 0 Then
+            LV_Dumps.ContextMenuStrip = Nothing
+        Else
+            LV_Dumps.ContextMenuStrip = cms_OpenFileLocation
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The menu serves LV_Dumps and LV_Version, which sit on different tabs, so the selected tab
+    ''' tells which list it was opened on. Their rows start with the file path; Explorer opens the
+    ''' file's folder with the file selected. Mono opens the menu before MouseUp, while a right click
+    ''' beside the rows may still clear the selection.
+    ''' </summary>
+    Private Sub OpenFileLocation_Click(sender As Object, e As EventArgs) Handles OpenFileLocation.Click
+        Dim SourceList As ListView = If(TabControl1.SelectedTab Is UserModeDumpsTab, LV_Dumps, LV_Version)
+        If SourceList.SelectedItems.Count = 0 Then Exit Sub
+        Process.Start("explorer.exe", "/select,""" & SourceList.SelectedItems(0).Text & """")
+    End Sub
+#End Region
+
 End Class
