@@ -559,6 +559,659 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Fills row 0 with the port monitors. A monitor counts as installed when one of the print
+    ''' monitors registered with the spooler names its DLL as Driver. Any installed monitor makes
+    ''' the row available, and the sources at positions 0 and 7 to 9 decide the status.
+    ''' </summary>
+    Private Sub EnumThinmon()
+
+        Dim ItemNumb As Integer = 0
+
+        Try
+
+            ' The flags are only ever set to True here, like the component flags of Software.
+            Dim MonitorsKey As RegistryKey = RenroNo.Architecture.HKLM.OpenSubKey("SYSTEM\CurrentControlSet\Control\Print\Monitors")
+            If MonitorsKey IsNot Nothing Then
+                For Each MonitorName As String In MonitorsKey.GetSubKeyNames
+                    Dim MonitorDriver As String = CStr(MonitorsKey.OpenSubKey(MonitorName).GetValue("Driver", "")).ToLower
+                    If MonitorDriver.Contains("thinmon.dll") Then IsThinmonInstalled = True
+                    If MonitorDriver.Contains("tpwpmon.dll") Then IsTPWPMonInstalled = True
+                    If MonitorDriver.Contains("tpvmmon.dll") Then IsTPVMMonInstalled = True
+                    If MonitorDriver.Contains("tpfmsmon.dll") Then IsTPFMSMonInstalled = True
+                Next
+            End If
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If IsThinmonInstalled = True Or IsTPWPMonInstalled = True Or IsTPVMMonInstalled = True Or IsTPFMSMonInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("Thinmon"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(0))) > 0 Or CInt(HTDebugValues.Item(TPModuleList(7))) > 0 Or
+                   CInt(HTDebugValues.Item(TPModuleList(8))) > 0 Or CInt(HTDebugValues.Item(TPModuleList(9))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("Thinmon"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumThinmon] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    Private Sub EnumTPAutoConnect()
+
+        Dim ItemNumb As Integer = 1
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If Software.IsTPACSvcInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("TPAutoConnect"), CorporateColor, Color.White, Form1.DefaultFont)
+                ' Position 10 is the AutoConnect program in the session and 11 its service.
+                If CInt(HTDebugValues.Item(TPModuleList(10))) > 0 Or CInt(HTDebugValues.Item(TPModuleList(11))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("TPAutoConnect"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumTPAutoConnect] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    Private Sub EnumTPACCloudService()
+
+        Dim ItemNumb As Integer = 13
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If Software.IsTPACCloudSvcInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("TPACCloud"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(12))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("TPACCloud"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumTPACCloudService] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    Private Sub EnumEzeepConnector()
+
+        Dim ItemNumb As Integer = 14
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            ' The connector on a workstation and the one for print servers log through the same
+            ' source at position 30.
+            If Software.IsEZPConnectorInstalled = True Or Software.IsEZPConnectorPSInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("EzeepConnector"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(30))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("EzeepConnector"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumEzeepConnector] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The transport service logs through NLog. GetDebugVaules sets position 32 to 1 when the
+    ''' NLog.config next to the service holds the component's target.
+    ''' </summary>
+    Private Sub EnumTPTransportService()
+
+        Dim ItemNumb As Integer = 15
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If Software.IsTPTransportInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("TPTransport"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(32))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("TPTransport"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumTPTransportService] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The LPD daemon logs through Serilog, set in the appSettings of its .exe.config. Position 33
+    ''' is 1 when that file holds them.
+    ''' </summary>
+    Private Sub EnumTPLPDaemon()
+
+        Dim ItemNumb As Integer = 16
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If Software.IsTPLPDaemonInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("TPLPDaemon"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(33))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("TPLPDaemon"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumTPLPDaemon] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' The IPP gateway logs through Serilog, set in the appsettings.json next to the service.
+    ''' Position 34 is 1 when that file holds a Serilog section.
+    ''' </summary>
+    Private Sub EnumTPIPPGateway()
+
+        Dim ItemNumb As Integer = 17
+
+        Try
+
+            Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
+            LVI.SubItems.Clear()
+
+            If Software.IsTPIPPGatewayInstalled = True Then
+
+                LVI.Group = LVLogGroup_Available
+                LVI.SubItems.Add(HTComponents.Item("TPIPPGateway"), CorporateColor, Color.White, Form1.DefaultFont)
+                If CInt(HTDebugValues.Item(TPModuleList(34))) > 0 Then
+                    LVI.SubItems.Add("Enabled", Color.DarkSeaGreen, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                    LVI.Checked = True
+                Else
+                    LVI.SubItems.Add("Disabled", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+                End If
+
+            Else
+                LVI.Group = LVLogGroup_Unavailable
+                LVI.SubItems.Add(HTComponents.Item("TPIPPGateway"), Color.Gray, Color.White, Form1.DefaultFont)
+                LVI.SubItems.Add("Not installed", Color.Gray, Color.White, New Font(Form1.DefaultFont, Drawing.FontStyle.Bold))
+            End If
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [EnumTPIPPGateway] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Returns the LV_Logging row with this number and adds it on first use. The number is kept
+    ''' as the row's Name, so every refresh of a component finds the same row again. Sub-items
+    ''' keep their own colours.
+    ''' </summary>
+    Private Function GetLoggingItem(ByVal ItemNumb As Integer) As ListViewItem
+
+        If LV_Logging.Items.ContainsKey(CStr(ItemNumb)) = False Then
+            LV_Logging.Items.Add(New ListViewItem With {.Name = CStr(ItemNumb), .UseItemStyleForSubItems = False})
+        End If
+        Return LV_Logging.Items(CStr(ItemNumb))
+
+    End Function
+
+    Private Delegate Sub GetDebugVaulesDelegate()
+    Private Delegate Sub EnumComponentsDelegate()
+
+    ''' <summary>
+    ''' Reads the current debug value of every module into HTDebugValues and the log folder into
+    ''' TPLogDir. Modules with registry logging take the DWORD of their name under
+    ''' SOFTWARE\DalroTo\Debug. The NLog and Serilog components (positions 32 to 34) get 1 when
+    ''' their configuration holds logging and 0 otherwise, so every Enum method reads alike.
+    ''' Runs on the UI thread because it shows the folder in TB_TPLogDir.
+    ''' </summary>
+    Private Sub GetDebugVaules()
+
+        ' Positions are fixed per component, see EnumTPVCGateway. Besides those: 0 and 7 to 9 for
+        ' the port monitors, 10 and 11 for AutoConnect, 12 for its cloud service, 30 for the
+        ' dalrotia Connector and 32 to 34 for the transport, LPD and IPP services. 35 to 52 are free.
+        Dim TPModules() As String = {"Thinmon", "TPVCGateway", "TPPrn", "TPPrnUI", "TPPrnView", "TPVLayer", "TPClient",
+                                     "TPWPMon", "TPVMMon", "TPFMSMon", "TPAutoConnect", "TPAutoConnSvc", "TPACCloud",
+                                     "TPLPDSrv", "TPConnect", "TPTCP", "TPRDP", "TPICA", "TPPCoIP", "TPBlast", "cclucs",
+                                     "TPMMC", "TPLicMMC", "TPPPMMC", "TPGenLic", "TPPortMMC", "TPTemplateMMC",
+                                     "TPMPrn", "TPMPrnUI", "TPMPrnView", "ezeepConnector", "TPPrintSvc",
+                                     "TPTransport", "TPLPDaemon", "TPIPPGateway"}
+        TPModules.CopyTo(TPModuleList, 0)
+
+        HTComponents.Item("Thinmon") = "DalroTo Port Monitors"
+        HTComponents.Item("TPAutoConnect") = "DalroTo AutoConnect"
+        HTComponents.Item("TPVCGateway") = "DalroTo VirtualChannel Gateway"
+        HTComponents.Item("TPOG") = "DalroTo Output Gateway"
+        HTComponents.Item("TPMG") = "DalroTo Mobile Gateway"
+        HTComponents.Item("VLayer") = "DalroTo V-Layer"
+        HTComponents.Item("TPClient") = "DalroTo Client"
+        HTComponents.Item("ConnectionProtocols") = "DalroTo Connection Protocols"
+        HTComponents.Item("HIS") = "DalroTo Host Integration Service"
+        HTComponents.Item("TPConnect") = "DalroTo Connection Service"
+        HTComponents.Item("TPManagementConsole") = "DalroTo Management Console"
+        HTComponents.Item("CCLUCS") = "DalroTo License Server (cclucs)"
+        HTComponents.Item("TPPrintSvc") = "DalroTo Print Service (High Availability)"
+        HTComponents.Item("TPACCloud") = "DalroTo AutoConnect Cloud Service"
+        HTComponents.Item("EzeepConnector") = "dalrotia Connector"
+        HTComponents.Item("TPTransport") = "DalroTo Transport Service"
+        HTComponents.Item("TPLPDaemon") = "DalroTo LPD Daemon"
+        HTComponents.Item("TPIPPGateway") = "DalroTo IPP Gateway"
+
+        ' Row number to the positions of its modules. Apply writes these modules and each one logs
+        ' to its name plus ".log" in TPLogDir.
+        LogFileSizeMapping.Item(0) = {0, 7, 8, 9}
+        LogFileSizeMapping.Item(1) = {10, 11}
+        LogFileSizeMapping.Item(2) = {1}
+        LogFileSizeMapping.Item(3) = {2, 3, 4}
+        LogFileSizeMapping.Item(4) = {27, 28, 29}
+        LogFileSizeMapping.Item(5) = {5}
+        LogFileSizeMapping.Item(6) = {6}
+        LogFileSizeMapping.Item(7) = {15, 16, 17, 18, 19}
+        LogFileSizeMapping.Item(8) = {13}
+        LogFileSizeMapping.Item(9) = {14}
+        LogFileSizeMapping.Item(10) = {21, 22, 23, 24, 25, 26}
+        LogFileSizeMapping.Item(11) = {20}
+        LogFileSizeMapping.Item(12) = {31}
+        LogFileSizeMapping.Item(13) = {12}
+        LogFileSizeMapping.Item(14) = {30}
+        LogFileSizeMapping.Item(15) = {32}
+        LogFileSizeMapping.Item(16) = {33}
+        LogFileSizeMapping.Item(17) = {34}
+
+        Try
+
+            Logging.TPKey = RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\DalroTo")
+            Dim DebugKey As RegistryKey = RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\DalroTo\Debug")
+            For Each TPModule As String In TPModules
+                HTDebugValues.Item(TPModule) = If(DebugKey Is Nothing, 0, DebugKey.GetValue(TPModule, 0))
+            Next
+
+            If Software.IsTPTransportInstalled = True Then
+                HTDebugValues.Item(TPModuleList(32)) = If(Logging.CheckLoggingInNlogConfig(IO.Path.GetDirectoryName(Software.pathTPTransportSvc) & "\NLog.config", TPModuleList(32)), 1, 0)
+            End If
+            If Software.IsTPLPDaemonInstalled = True Then
+                HTDebugValues.Item(TPModuleList(33)) = If(Logging.CheckLoggingInSerilogConfig(IO.Path.ChangeExtension(Software.pathTPLPDaemonSvc, ".exe.config")), 1, 0)
+            End If
+            If Software.IsTPIPPGatewayInstalled = True Then
+                HTDebugValues.Item(TPModuleList(34)) = If(Logging.CheckLoggingInSerilogJsonConfig(IO.Path.GetDirectoryName(Software.pathTPIPPGatewaySvc) & "\appsettings.json"), 1, 0)
+            End If
+
+            ' The DalroTo client inside the VMware Horizon client keeps its own value, which
+            ' EnumDalroToClient reads besides position 6.
+            Dim VMViewClientKey As RegistryKey = RenroNo.Architecture.HKLM.OpenSubKey("SOFTWARE\VMware, Inc.\VMware Virtual Printing\Debug")
+            ClientDebugValue_VMViewClient = If(VMViewClientKey Is Nothing, 0, VMViewClientKey.GetValue(TPModuleList(6), 0))
+
+            ' A folder picked with Browse but not yet applied is kept.
+            If TPLogDirChanged = False Then
+                TPLogDir = Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\Logs"
+                If Logging.TPKey IsNot Nothing Then TPLogDir = Logging.TPKey.GetValue("TPDULogPath", TPLogDir)
+            End If
+            TB_TPLogDir.Text = TPLogDir
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [GetDebugVaules] " & ex.Message
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Called by the scan worker. EnumComponents fills LV_Logging, so it runs on the UI thread.
+    ''' </summary>
+    Private Sub EnumComponentsInvoke()
+        If InvokeRequired Then
+            Invoke(New EnumComponentsDelegate(AddressOf EnumComponents))
+        Else
+            EnumComponents()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills every logging row from the values GetDebugVaules read, in the order of the row
+    ''' numbers, and enables Apply for administrators.
+    ''' </summary>
+    Private Sub EnumComponents()
+
+        If LV_Logging.Groups.Contains(LVLogGroup_Available) = False Then
+            LV_Logging.Groups.Add(LVLogGroup_Available)
+            LV_Logging.Groups.Add(LVLogGroup_Unavailable)
+        End If
+
+        EnumThinmon()
+        EnumTPAutoConnect()
+        EnumTPVCGateway()
+        EnumTPOG()
+        EnumTPMG()
+        EnumVLayer()
+        EnumDalroToClient()
+        EnumConnectionProtocols()
+        EnumHIS()
+        EnumTPConnectionService()
+        EnumTPManagementConsole()
+        EnumCCLUCS()
+        EnumTPHA()
+        EnumTPACCloudService()
+        EnumEzeepConnector()
+        EnumTPTransportService()
+        EnumTPLPDaemon()
+        EnumTPIPPGateway()
+
+        If UserAccountControl.IsRunAsAdmin = True Then
+            btn_LoggingApply.Enabled = True
+        End If
+        PendingServiceRestart()
+
+    End Sub
+
+    ''' <summary>
+    ''' The restart notice, its picture and Apply and Restart Service(s) show while any service
+    ''' still waits for its restart.
+    ''' </summary>
+    Private Sub PendingServiceRestart()
+        PBTPLoggingInfo.Visible = IsPendingSvcRestart
+        LabelTPLoggingInfo.Visible = IsPendingSvcRestart
+        btn_LoggingApplySvcRestart.Enabled = IsPendingSvcRestart
+    End Sub
+
+    ''' <summary>
+    ''' Shows in each row's size column the total size of its modules' log files in TPLogDir. A
+    ''' row without any log file has no size column. From 100 MB on the size is marked gold and
+    ''' from 1 GB on red, which the report takes over. LogFileSizeTimer calls this every three
+    ''' seconds.
+    ''' </summary>
+    Private Sub UpdateLogFileSizes(ByVal sender As Object, ByVal e As EventArgs)
+
+        Try
+
+            For Each Row As KeyValuePair(Of Integer, Integer()) In LogFileSizeMapping
+                Dim LVI As ListViewItem = GetLoggingItem(Row.Key)
+                Dim LogSize As Long = -1
+                For Each Position As Integer In Row.Value
+                    Dim LogFile As New FileInfo(TPLogDir & "\" & TPModuleList(Position) & ".log")
+                    If LogFile.Exists Then LogSize = Math.Max(LogSize, 0) + LogFile.Length
+                Next
+
+                ' Rows whose status could not be shown have fewer than three columns and get no size.
+                If LogSize < 0 Or LVI.SubItems.Count < 3 Then
+                    If LVI.SubItems.Count > 3 Then LVI.SubItems.RemoveAt(3)
+                Else
+                    If LVI.SubItems.Count = 3 Then LVI.SubItems.Add("")
+                    If LogSize < 1048576 Then
+                        LVI.SubItems(3).Text = Math.Ceiling(LogSize / 1024) & " KB"
+                    Else
+                        LVI.SubItems(3).Text = Math.Round(LogSize / 1048576, 1) & " MB"
+                    End If
+                    If LogSize >= 1073741824 Then
+                        LVI.SubItems(3).BackColor = Color.Red
+                    ElseIf LogSize >= 104857600 Then
+                        LVI.SubItems(3).BackColor = Color.Gold
+                    Else
+                        LVI.SubItems(3).BackColor = Color.White
+                    End If
+                End If
+            Next
+
+        Catch ex As Exception
+
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [UpdateLogFileSizes] " & ex.Message
+
+        End Try
+
+    End Sub
+
+
+#End Region
+
+#Region "Logging Handlers"
+
+    Private Sub CB_EnableAll_CheckedChanged(sender As Object, e As EventArgs) Handles CB_EnableAll.CheckedChanged
+        For Each LVI As ListViewItem In LV_Logging.Items
+            If LVI.Group Is LVLogGroup_Available Then LVI.Checked = CB_EnableAll.Checked
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Enable All and Disable All of cms_Logging check or uncheck every available row, like the
+    ''' check box above the list. Rows of components that are not installed stay as they are.
+    ''' </summary>
+    Private Sub EnableAll_Click(sender As Object, e As EventArgs) Handles EnableAll.Click, DisableAll.Click
+        For Each LVI As ListViewItem In LV_Logging.Items
+            If LVI.Group Is LVLogGroup_Available Then LVI.Checked = (sender Is EnableAll)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The picked folder is only shown here. The next Apply writes it for every checked row and
+    ''' saves it.
+    ''' </summary>
+    Private Sub btnTPLogBrowse_Click(sender As Object, e As EventArgs) Handles btnTPLogBrowse.Click
+        TPLogBrowse.SelectedPath = TPLogDir
+        If TPLogBrowse.ShowDialog() = DialogResult.OK Then
+            TPLogDir = TPLogBrowse.SelectedPath
+            TB_TPLogDir.Text = TPLogDir
+            TPLogDirChanged = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the logging setting of each available row whose check box differs from its state,
+    ''' and of each checked row when the log folder changed: debug values under
+    ''' SOFTWARE\DalroTo\Debug for registry modules, the configuration file for NLog and Serilog
+    ''' components. The service that loads a changed component is marked for a restart. The log
+    ''' folder is saved and the rows are read again. Form1.5 calls this through PerformClick.
+    ''' </summary>
+    Private Sub btn_LoggingApply_Click(sender As Object, e As EventArgs) Handles btn_LoggingApply.Click
+
+        Try
+            Directory.CreateDirectory(TPLogDir)
+            RenroNo.Architecture.HKLM.CreateSubKey("SOFTWARE\DalroTo").SetValue("TPDULogPath", TPLogDir, RegistryValueKind.String)
+        Catch ex As Exception
+            TS_TPLoggingError.Visible = True
+            TS_TPLoggingError.Text = "Error: [LoggingApply] " & ex.Message
+        End Try
+
+        For Each Row As KeyValuePair(Of Integer, Integer()) In LogFileSizeMapping
+            Try
+                Dim LVI As ListViewItem = GetLoggingItem(Row.Key)
+                If LVI.Group Is LVLogGroup_Available AndAlso
+                   (LVI.Checked <> (LVI.SubItems(2).Text = "Enabled") Or (LVI.Checked And TPLogDirChanged)) Then
+
+                    Dim DebugValue As Integer = If(LVI.Checked, 1, 0)
+                    Select Case Row.Key
+                        Case 15
+                            Dim NLogConfig As String = IO.Path.GetDirectoryName(Software.pathTPTransportSvc) & "\NLog.config"
+                            If LVI.Checked Then
+                                Logging.EnableLoggingInNLogConfig(TPModuleList(32), TPLogDir, NLogConfig)
+                            Else
+                                ' The service's own settings in the file are kept.
+                                Logging.DisableLoggingInNLogConfig(NLogConfig, True, False, TPModuleList(32))
+                            End If
+                        Case 16
+                            Dim ComponentPath As String = IO.Path.GetDirectoryName(Software.pathTPLPDaemonSvc) & "\"
+                            Dim ComponentName As String = IO.Path.GetFileNameWithoutExtension(Software.pathTPLPDaemonSvc)
+                            If LVI.Checked Then
+                                Logging.EnableLoggingInSerilogConfig(TPLogDir, ComponentPath, ComponentName)
+                            Else
+                                Logging.DisableLoggingInSerilogConfig(TPLogDir, ComponentPath, ComponentName)
+                            End If
+                        Case 17
+                            Dim JsonConfig As String = IO.Path.GetDirectoryName(Software.pathTPIPPGatewaySvc) & "\appsettings.json"
+                            If LVI.Checked Then
+                                Logging.EnableLoggingInSerilogJsonConfig(TPLogDir, JsonConfig, TPModuleList(34))
+                            Else
+                                Logging.DisableLoggingInSerilogJsonConfig(JsonConfig)
+                            End If
+                        Case Else
+                            ' From this version on the management console logs through the NLog.config
+                            ' that EnumTPManagementConsole looks for.
+                            If Row.Key = 10 And Licenses.CCLUCSVersion >= 201326597 Then
+                                Dim NLogNewFile As String = Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\WebApps\NLog.config"
+                                If LVI.Checked Then
+                                    Logging.EnableLoggingInNLogConfig(TPModuleList(21), TPLogDir, NLogNewFile)
+                                Else
+                                    Logging.DisableLoggingInNLogConfig(NLogNewFile)
+                                End If
+                            Else
+                                Dim DebugKey As RegistryKey = RenroNo.Architecture.HKLM.CreateSubKey("SOFTWARE\DalroTo\Debug")
+                                For Each Position As Integer In Row.Value
+                                    DebugKey.SetValue(TPModuleList(Position), DebugValue, RegistryValueKind.DWord)
+                                Next
+                            End If
+                            If Row.Key = 6 And Software.IsVMViewClientInstalled = True Then
+                                RenroNo.Architecture.HKLM.CreateSubKey("SOFTWARE\VMware, Inc.\VMware Virtual Printing\Debug").SetValue(TPModuleList(6), DebugValue, RegistryValueKind.DWord)
+                            End If
+                    End Select
+
+                    ' The service that loads the component. A stopped transport, LPD or IPP service
+                    ' reads its configuration when it next starts, and the management console runs in
+                    ' no service, so neither needs a restart.
+                    Select Case Row.Key
+                        Case 0, 3, 4, 5
+                            SvcSpoolerPending = True
+                        Case 1
+                            SvcTPAutoConnectPending = True
+                        Case 2
+                            SvcTPVCGatewayPending = True
+                        Case 6, 7
+                            If Software.IsTPClientServiceInstalled = True Then SvcThn32SvcPending = True
+                            If Row.Key = 7 And Software.IsTPEngineInstalled = True Then SvcSpoolerPending = True
+                        Case 8
+                            SvcTPLPDSrvPending = True
+                        Case 9
+                            SvcTPConnectPending = True
+                        Case 11
+                            SvcCCLUCSPending = True
+                        Case 12
+                            SvcTPPrintSvcPending = True
+                        Case 13
+                            SvcTPACCloudPending = True
+                        Case 14
+                            If Software.IsEZPConnectorPSInstalled = True Then SvcEzeepConnectorforPSPending = True
+                        Case 15
+                            If TPTransportSvcStatus = ServiceControllerStatus.Running Then SvcTPTransportPending = True
+                        Case 16
+                            If TPLPDaemonSvcStatus = ServiceControllerStatus.Running Then SvcTPLPDaemonPending = True
+                        Case 17
+                            If TPIPPGatewaySvcStatus = ServiceControllerStatus.Running Then SvcTPIPPGatewayPending = True
+                    End Select
+
+                End If
+            Catch ex As Exception
+                TS_TPLoggingError.Visible = True
+                TS_TPLoggingError.Text = "Error: [LoggingApply] " & ex.Message
+            End Try
+        Next
+
+        TPLogDirChanged = False
+        GetDebugVaules()
+        EnumComponents()
+        UpdateLogFileSizes(Nothing, Nothing)
+
+    End Sub
+
+    Private Sub OpenLogFileLocation_Click(sender As Object, e As EventArgs) Handles OpenLogFileLocation.Click
+        Process.Start("explorer.exe", """" & TPLogDir & """")
+    End Sub
+
 #End Region
 
 #End Region

@@ -1,0 +1,95 @@
+''' <summary>
+''' The DalroTo Logging tab of the scanned main window on the test machine, where the DalroTo
+''' Engine, AutoConnect and the Transport service (NLog) are installed and the IPP gateway is not.
+''' </summary>
+Public Class LoggingTests
+
+    Private Shared Function LoggingTab() As RenroNo.Form1
+        Dim Form As RenroNo.Form1 = RenroNo.My.MyProject.Forms.Form1
+        Form.Show()
+        Dim Deadline As Date = Now.AddMinutes(2)
+        Do Until Form.TSM_Rescan.Enabled Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Form.TabControl1.SelectedTab = Form.DalroToLoggingTab
+        Return Form
+    End Function
+
+    Private Shared Function Row(Form As RenroNo.Form1, Component As String) As ListViewItem
+        Return Form.LV_Logging.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = Component)
+    End Function
+
+    Private Shared Function DebugValue(Name As String) As Object
+        Return Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\DalroTo\Debug").GetValue(Name)
+    End Function
+
+    <Fact>
+    Public Sub CheckedComponentGetsItsDebugValueAndTheRestartNotice()
+        Dim Form = LoggingTab()
+        Row(Form, "DalroTo AutoConnect").Checked = True
+        Form.btn_LoggingApply.PerformClick()
+        Assert.Equal(1, DebugValue("TPAutoConnSvc"))
+        Assert.Equal("Enabled", Row(Form, "DalroTo AutoConnect").SubItems(2).Text)
+        Assert.True(Form.LabelTPLoggingInfo.Visible And Form.btn_LoggingApplySvcRestart.Enabled)
+
+        Row(Form, "DalroTo AutoConnect").Checked = False
+        Form.btn_LoggingApply.PerformClick()
+        Assert.Equal(0, DebugValue("TPAutoConnSvc"))
+        Assert.Equal("Disabled", Row(Form, "DalroTo AutoConnect").SubItems(2).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ChangedLogFolderGoesIntoTheNLogConfigAndIsSaved()
+        Dim Form = LoggingTab()
+        Dim NLogConfig As String = Environment.GetEnvironmentVariable("ProgramFiles") & "\DalroTo\Transport\NLog.config"
+        Form.TPLogDir = Path.Combine(Path.GetTempPath(), "DalroToLogs")
+        Form.TPLogDirChanged = True
+        Row(Form, "DalroTo Transport Service").Checked = True
+        Form.btn_LoggingApply.PerformClick()
+        Assert.Contains("value=""" & Form.TPLogDir & "\""", File.ReadAllText(NLogConfig))
+        Assert.Equal(Form.TPLogDir, Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\DalroTo").GetValue("TPDULogPath"))
+        Assert.Equal("Enabled", Row(Form, "DalroTo Transport Service").SubItems(2).Text)
+
+        Row(Form, "DalroTo Transport Service").Checked = False
+        Form.btn_LoggingApply.PerformClick()
+        Assert.DoesNotContain("PlainFile_TPTransport", File.ReadAllText(NLogConfig))
+        Assert.Equal("Disabled", Row(Form, "DalroTo Transport Service").SubItems(2).Text)
+    End Sub
+
+    <Fact>
+    Public Sub ComponentNotInstalledIsUnavailable()
+        Dim IPPGateway = Row(LoggingTab(), "DalroTo IPP Gateway")
+        Assert.Equal("Not installed", IPPGateway.SubItems(2).Text)
+        Assert.Equal("Unavailable", IPPGateway.Group.Header)
+    End Sub
+
+    <Fact>
+    Public Sub EnableAllAndDisableAllSetEveryAvailableRow()
+        Dim Form = LoggingTab()
+        Dim Rows = Form.LV_Logging.Items.Cast(Of ListViewItem).ToList()
+        Dim Shown = Rows.Select(Function(i) i.Checked).ToList()
+        Form.EnableAll.PerformClick()
+        Assert.All(Rows, Sub(i) Assert.Equal(i.Group.Header = "Available", i.Checked))
+        Form.DisableAll.PerformClick()
+        Assert.DoesNotContain(Rows, Function(i) i.Checked)
+        For n As Integer = 0 To Rows.Count - 1
+            Rows(n).Checked = Shown(n)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LogFilesShowTheirSize()
+        Dim Form = LoggingTab()
+        Dim LogFile As String = Form.TPLogDir & "\TPAutoConnSvc.log"
+        Directory.CreateDirectory(Form.TPLogDir)
+        File.WriteAllBytes(LogFile, New Byte(2 * 1048576 - 1) {})
+        Dim Deadline As Date = Now.AddSeconds(10)
+        Do Until Row(Form, "DalroTo AutoConnect").SubItems.Count > 3 Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        File.Delete(LogFile)
+        Assert.Equal("2 MB", Row(Form, "DalroTo AutoConnect").SubItems(3).Text)
+    End Sub
+End Class
