@@ -9,8 +9,12 @@ MACHINE="${RENRONO_MACHINE:-/tmp/renrono-machine}"
 dotnet build "$ROOT/src/RenroNo.vbproj" -nologo -v q
 bash "$ROOT/stubs/machine/setup.sh" "$MACHINE"
 bash "$ROOT/stubs/ldap/start-ldap.sh" --stop "$MACHINE/ldap" 2>/dev/null || true
-[ -e "$MACHINE/ldap" ] || bash "$ROOT/stubs/ldap/start-ldap.sh" --generate-users > "$MACHINE/users.ldif"
-bash "$ROOT/stubs/ldap/start-ldap.sh" --ldif "$MACHINE/users.ldif" "$MACHINE/ldap" 3890 >/dev/null
+if [ -e "$MACHINE/ldap" ]; then
+    bash "$ROOT/stubs/ldap/start-ldap.sh" "$MACHINE/ldap" 3890 >/dev/null
+else
+    bash "$ROOT/stubs/ldap/start-ldap.sh" --generate-users > "$MACHINE/users.ldif"
+    bash "$ROOT/stubs/ldap/start-ldap.sh" --ldif "$MACHINE/users.ldif" "$MACHINE/ldap" 3890 >/dev/null
+fi
 cd "$ROOT/src/bin/Debug/net48"
 mapfile -t VARS < "$MACHINE/env"
 exec env "${VARS[@]}" PATH="$ROOT/stubs/bin:$PATH" mono RenroNo.exe "$@"
