@@ -5,13 +5,7 @@
 Public Class LoggingTests
 
     Private Shared Function LoggingTab() As RenroNo.Form1
-        Dim Form As RenroNo.Form1 = RenroNo.My.MyProject.Forms.Form1
-        Form.Show()
-        Dim Deadline As Date = Now.AddMinutes(2)
-        Do Until Form.TSM_Rescan.Enabled Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Dim Form As RenroNo.Form1 = ScanTests.ScannedForm1()
         Form.TabControl1.SelectedTab = Form.DalroToLoggingTab
         Return Form
     End Function

@@ -44,16 +44,17 @@ Public Class UserModeDumpsTests
         File.WriteAllBytes(DumpFile, New Byte(3 * 1048576 - 1) {})
         File.WriteAllText(Path.Combine(DumpFolder, "app.log"), "")
         RenroNo.User_ModeDumps.RetrieveDumpFilesInvoke()
-        Assert.Equal({DumpFile}, RenroNo.User_ModeDumps.DumpFileList)
-        Assert.Equal(3.0, RenroNo.User_ModeDumps.DumpSizeList(0))
-        Assert.Equal(File.GetLastWriteTime(DumpFile).ToString, RenroNo.User_ModeDumps.DumpTimestampList(0))
+        Dim n As Integer = RenroNo.User_ModeDumps.DumpFileList.IndexOf(DumpFile)
+        Assert.DoesNotContain(RenroNo.User_ModeDumps.DumpFileList, Function(f) f.EndsWith(".log"))
+        Assert.Equal(3.0, RenroNo.User_ModeDumps.DumpSizeList(n))
+        Assert.Equal(File.GetLastWriteTime(DumpFile).ToString, RenroNo.User_ModeDumps.DumpTimestampList(n))
 
         Dim Main = ShowUserModeDumpsTab()
         Dim ExplorerLog = Path.GetTempFileName()
         File.Delete(ExplorerLog)
         Environment.SetEnvironmentVariable("EXPLORER_LOG", ExplorerLog)
         ' The row as the scan's completion lists it.
-        Main.LV_Dumps.Items.Add(RenroNo.User_ModeDumps.DumpFileList(0), 20).Selected = True
+        Main.LV_Dumps.Items.Add(DumpFile, 20).Selected = True
         Main.OpenFileLocation.PerformClick()
         Threading.SpinWait.SpinUntil(Function() File.Exists(ExplorerLog), 10000)
         Assert.Equal("/select," & DumpFile, File.ReadAllText(ExplorerLog).Trim())

@@ -1,0 +1,72 @@
+''' <summary>
+''' The main window as the program starts it on the test machine (Windows 6.3 Server with the
+''' DalroTo Engine, AutoConnect, Transport, the License Server and a dalrotia Connector).
+''' </summary>
+Public Class ScanTests
+
+    ''' <summary>
+    ''' Shows Form1, whose Load starts the scan, and waits until the scan has completed.
+    ''' </summary>
+    Friend Shared Function ScannedForm1() As RenroNo.Form1
+        Dim Form As RenroNo.Form1 = RenroNo.My.MyProject.Forms.Form1
+        Form.Show()
+        Dim Deadline As Date = Now.AddMinutes(2)
+        Do Until Form.TSM_Rescan.Enabled Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return Form
+    End Function
+
+    Private Shared Function Texts(List As ListView) As String()
+        Return List.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ScanFillsSystemInformationProductsServicesAndVersions()
+        Dim Form = ScannedForm1()
+        Assert.Equal("Scan completed", Form.TS_LabelStatus.Text)
+        Assert.Equal({"6.3", "9600"}, {Form.ServicePack.Text, Form.Build.Text})
+        Assert.EndsWith("\Windows\system32\spool\PRINTERS", Form.SpoolDirectory.Text)
+        Assert.Contains(Texts(Form.LV_Products), Function(r) r.StartsWith("DalroTo Engine|64bit|13.0.4.112"))
+        Assert.Contains("DalroTo Transport Service|Running", Texts(Form.LV_Services).Select(Function(r) r.Substring(0, r.LastIndexOf("|"))))
+        Assert.Contains(Texts(Form.LV_Version), Function(r) r.Contains("DalroTo Engine\/TPView.dll|13.0.4.112|"))
+        Assert.Equal("Checkmark.png", Form.ImageList.Images.Keys(19))
+    End Sub
+
+    <Fact>
+    Public Sub RecommendedUpdatesFollowTheServicingPackages()
+        Dim Rows = Texts(ScannedForm1().LV_Hotfixes)
+        Assert.Equal(2, Rows.Length)
+        Assert.StartsWith("KB2955164|Yes|", Rows(0))
+        Assert.StartsWith("KB3013769|No|", Rows(1))
+    End Sub
+
+    <Fact>
+    Public Sub DalrotiaConnectorBringsTheEzeepTabAndTheBlueColour()
+        Dim Form = ScannedForm1()
+        Assert.Contains(Form.ezeepBlueTab, Form.TabControl1.TabPages.Cast(Of TabPage))
+        Assert.Equal("3f2a9c1e-7b4d-4e8a-9f10-2c6d8e4b1a57", Form.Label_ezpUserGUIDValue.Text)
+        Assert.Equal("a81c4e2f-5d3b-4c7a-8e69-1f0b2d3c4e5f", Form.Label_ezpOUGUIDValue.Text)
+        Assert.Equal("Not available", Form.Label_ezeepStatusValue.Text)
+        Assert.Equal(Color.FromArgb(18, 156, 194), Form.CorporateColor)
+    End Sub
+
+    <Fact>
+    Public Sub InstalledHotfixesComeFromWMIAndAMissingRepositoryLeavesNone()
+        RenroNo.MSHotFixes.GetHotFixes()
+        Dim HF = RenroNo.MSHotFixes.HFCollection.Single(Function(h) h.HFID = "KB2493115")
+        Assert.Equal({"Hotfix", "3/14/2016"}, {HF.HFDescription, HF.HFInstalledOn})
+        Assert.Contains("2493115", HF.HFLink)
+
+        Dim Repository = Environment.GetEnvironmentVariable("WMI_REPOSITORY")
+        Environment.SetEnvironmentVariable("WMI_REPOSITORY", Path.GetTempPath())
+        Try
+            RenroNo.MSHotFixes.GetHotFixes()
+        Finally
+            Environment.SetEnvironmentVariable("WMI_REPOSITORY", Repository)
+        End Try
+        Assert.Empty(RenroNo.MSHotFixes.HFCollection)
+        Assert.StartsWith("Error: [GetHotFixes]", RenroNo.My.MyProject.Forms.Form1.TS_TPLoggingError.Text)
+    End Sub
+End Class
