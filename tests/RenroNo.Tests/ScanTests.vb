@@ -35,6 +35,23 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub RestartSelectedServiceStartsAStoppedService()
+        Dim Form = ScannedForm1()
+        Using Transport As New System.ServiceProcess.ServiceController With {.ServiceName = "TPTransport"}
+            If Transport.Status = System.ServiceProcess.ServiceControllerStatus.Running Then Transport.Stop()
+        End Using
+        Form.TabControl1.SelectedTab = Form.DalroToLoggingTab
+        Form.LV_Services.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "DalroTo Transport Service").Selected = True
+        Form.btnRestartService.PerformClick()
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Form.TS_LabelStatus.Text = "DalroTo Transport Service restarted" Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.Contains("DalroTo Transport Service|Running", Texts(Form.LV_Services).Select(Function(r) r.Substring(0, r.LastIndexOf("|"))))
+    End Sub
+
+    <Fact>
     Public Sub RecommendedUpdatesFollowTheServicingPackages()
         Dim Rows = Texts(ScannedForm1().LV_Hotfixes)
         Assert.Equal(2, Rows.Length)
