@@ -574,9 +574,9 @@ Public Class TPUsers
                         CountInc += 1
                     End If
 
-                    ' A removed user is counted only while its license is still blocked. A removed
-                    ' user past its release date falls into none of the three totals.
-                    If TempTPUser.ADSI_ISLicBlocked And TempTPUser.ADSI_IsUserRemoved And Not TempTPUser.ADSI_IsTPEnabled And Not TempTPUser.ADSI_IsTPMPEnabled Then
+                    ' A removed user counts as removed whether or not its license is still blocked, as
+                    ' the Removed Users group lists it and recovering moves it to the disabled count.
+                    If TempTPUser.ADSI_IsUserRemoved And Not TempTPUser.ADSI_IsTPEnabled And Not TempTPUser.ADSI_IsTPMPEnabled Then
                         UsersRemovedCount += 1
                     ElseIf Not TempTPUser.ADSI_IsUserRemoved And Not TempTPUser.ADSI_IsTPEnabled And Not TempTPUser.ADSI_IsTPMPEnabled Then
                         UsersDisabledCount += 1
@@ -1034,21 +1034,21 @@ Public Class TPUsers
                 ' order. Sorting only the ListView would order just the current page.
                 Select Case e.Column
                     Case 0 '= Display name
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_DisplayName.CompareTo(y.ADSI_DisplayName))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_DisplayName.CompareTo(x.ADSI_DisplayName))
                     Case 1 '= user account
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_User.CompareTo(y.ADSI_User))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_User.CompareTo(x.ADSI_User))
                     Case 2 '= user SID
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_SID.CompareTo(y.ADSI_SID))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_SID.CompareTo(x.ADSI_SID))
                     Case 3 '= TP enabled
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_IsTPEnabled.CompareTo(y.ADSI_IsTPEnabled))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_IsTPEnabled.CompareTo(x.ADSI_IsTPEnabled))
                     Case 4 '= TPMP enabled
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_IsTPMPEnabled.CompareTo(y.ADSI_IsTPMPEnabled))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_IsTPMPEnabled.CompareTo(x.ADSI_IsTPMPEnabled))
                     Case 5 '= enabled time
                         Me.TPUserList.Sort(Function(x, y) y.ADSI_EnabledDateTime.CompareTo(x.ADSI_EnabledDateTime))
                     Case 6 '= release time
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_LicReleaseDate.CompareTo(y.ADSI_LicReleaseDate))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_LicReleaseDate.CompareTo(x.ADSI_LicReleaseDate))
                     Case 7 '= lic user status numeric to use overall user status
-                        Me.TPUserList.Sort(Function(x, y) x.ADSI_UserStatus.CompareTo(y.ADSI_UserStatus))
+                        Me.TPUserList.Sort(Function(x, y) y.ADSI_UserStatus.CompareTo(x.ADSI_UserStatus))
                 End Select
             Else
                 ' Sort the column in ascending order.

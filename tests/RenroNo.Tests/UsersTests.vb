@@ -1,0 +1,128 @@
+''' <summary>
+''' The DalroTo Users window (TPUsers) against the test machine's directory: the 120 sample users of
+''' start-ldap.sh --generate-users, 84 of whom hold one of the 100 licences the license server grants.
+''' </summary>
+Public Class UsersTests
+
+    ''' <summary>
+    ''' TPUsers with its users fetched: shown the first time, refreshed after that. Its
+    ''' BackgroundWorker reports to this thread, as to the program's UI thread.
+    ''' </summary>
+    Private Shared Function UsersWindow() As RenroNo.TPUsers
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim Form As RenroNo.TPUsers = RenroNo.My.MyProject.Forms.TPUsers
+        If Form.Visible Then Form.TSM_Refresh.PerformClick() Else Form.Show()
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Form.TSM_Refresh.Enabled Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return Form
+    End Function
+
+    ''' <summary>
+    ''' The row of a disabled user who was never enabled (no licence, no enabled time), selected.
+    ''' </summary>
+    Private Shared Function NeverEnabledUser(Form As RenroNo.TPUsers) As RenroNo.TPUser
+        Dim User = Form.TPUserList.First(Function(u) u.ADSI_UserStatus = 4 And u.ADSI_EnabledDate = Date.MinValue And Not u.ADSI_IsUserRemoved)
+        Form.LV_LicUsers.SelectedItems.Clear()
+        Form.LV_LicUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Tag = User.ADSI_ObjectID).Selected = True
+        Return User
+    End Function
+
+    ''' <summary>
+    ''' dalroto-tpuserenabled of the user's entry as slapd holds it.
+    ''' </summary>
+    Private Shared Function DirectoryValue(User As RenroNo.TPUser) As String
+        Dim Port = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\DalroTo\CCLUCS").GetValue("LDAPPort")
+        Dim Dn = User.ADSI_ObjectPath.Substring(User.ADSI_ObjectPath.IndexOf("/"c, 7) + 1)
+        Dim Search = Process.Start(New ProcessStartInfo("ldapsearch", $"-x -LLL -H ldap://127.0.0.1:{Port} -s base -b ""{Dn}"" dalroto-tpuserenabled") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Output = Search.StandardOutput.ReadToEnd()
+        Search.WaitForExit()
+        Return Output.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Single(Function(l) l.StartsWith("dalroto-tpuserenabled:")).Split(" "c)(1)
+    End Function
+
+    <Fact>
+    Public Sub UsersAreListedInPagesOfAHundredWithCountsAndLicencesUsed()
+        Dim Form = UsersWindow()
+        Assert.Equal(120, Form.TPUserList.Count)
+        Assert.Equal(100, Form.LV_LicUsers.Items.Count)
+        Assert.Equal("Page 1 of 2", Form.Label_Page.Text)
+        Assert.Equal({"Users: 1 - 100 of 120", "Enabled Users: 72", "Disabled Users: 36", "Removed Users: 12", "84"},
+                     {Form.TS_StatusLabelOverallItems.Text, Form.TS_SL_EnabledCount.Text, Form.TS_SL_DisabledCount.Text, Form.TS_SL_BlockedCount.Text, Form.Label_LicensesUsedValue.Text})
+        Form.btn_PageNext.PerformClick()
+        Assert.Equal(20, Form.LV_LicUsers.Items.Count)
+        Assert.Equal("Users: 101 - 120 of 120", Form.TS_StatusLabelOverallItems.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SecondClickOnAColumnPagesAllUsersInDescendingOrder()
+        Dim Form = UsersWindow()
+        Dim ColumnClick = GetType(RenroNo.TPUsers).GetMethod("LV_LicUsers_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        ColumnClick.Invoke(Form, {Form.LV_LicUsers, New ColumnClickEventArgs(0)})
+        ColumnClick.Invoke(Form, {Form.LV_LicUsers, New ColumnClickEventArgs(0)})
+        Dim Names = Form.TPUserList.Select(Function(u) u.ADSI_DisplayName).ToList()
+        Assert.Equal(Names.OrderByDescending(Function(n) n, StringComparer.CurrentCulture), Names)
+    End Sub
+
+    <Fact>
+    Public Sub EnablingIsRefusedWhenEveryLicenceIsUsed()
+        Dim Form = UsersWindow()
+        Dim Usage = Path.Combine(Environment.GetEnvironmentVariable("WMI_REPOSITORY"), "localhost", "root", "DalroTo", "DalroTo_LicenseUsage.txt")
+        Dim Granted = File.ReadAllText(Usage)
+        Dim Refusal As String = Nothing
+        ' Closes the message box that refuses, keeping its title.
+        Dim Closer As New Windows.Forms.Timer With {.Interval = 200, .Enabled = True}
+        AddHandler Closer.Tick, Sub()
+                                    Dim Box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Text = "Not enough licenses.")
+                                    If Box IsNot Nothing Then Refusal = Box.Text : Box.Close()
+                                End Sub
+        Try
+            ' The license server now grants exactly the 84 licences in use.
+            File.WriteAllText(Usage, Granted.Replace("OverallLicenses:sint32=100", "OverallLicenses:sint32=84"))
+            Dim User = NeverEnabledUser(Form)
+            Form.TSMEnableSelectedUsers.PerformClick()
+            Assert.Equal("Not enough licenses.", Refusal)
+            Assert.Equal("FALSE", DirectoryValue(User))
+            Assert.False(User.ADSI_IsTPEnabled)
+        Finally
+            Closer.Dispose()
+            File.WriteAllText(Usage, Granted)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EnabledUserIsWrittenToTheDirectoryAndListedAfterRefresh()
+        Dim Form = UsersWindow()
+        Dim User = NeverEnabledUser(Form)
+        Form.TSMEnableSelectedUsers.PerformClick()
+        Assert.Equal("TRUE", DirectoryValue(User))
+
+        Form = UsersWindow()
+        User = Form.TPUserList.Single(Function(u) u.ADSI_ObjectPath = User.ADSI_ObjectPath)
+        Assert.True(User.ADSI_IsTPEnabled)
+        Assert.Equal("Enabled Users: 73", Form.TS_SL_EnabledCount.Text)
+
+        ' Disabling writes the user back as the other tests expect it.
+        Form.LV_LicUsers.SelectedItems.Clear()
+        Form.LV_LicUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Tag = User.ADSI_ObjectID).Selected = True
+        Form.TSMDisableSelectedUsers.PerformClick()
+        Assert.Equal("FALSE", DirectoryValue(User))
+    End Sub
+
+    <Fact>
+    Public Sub UserListIsExportedWithTheChosenLogoOrAsCsv()
+        Dim Form = UsersWindow()
+        Dim Report = Path.Combine(Path.GetTempPath(), "UserExport.mht")
+        RenroNo.CreateUserListReport.CustomLogo = New Drawing.Bitmap(40, 20)
+        RenroNo.CreateUserListReport.CreateUserListReportInvoke(False, True, 1, Report)
+        Dim Mht = File.ReadAllText(Report)
+        Assert.Equal(120, (Mht.Length - Mht.Replace("<tr><td><p><IMG", "").Length) \ "<tr><td><p><IMG".Length)
+        Assert.Contains("Content-Location: file:///C:/res/Logo.png" & vbNewLine & vbNewLine & RenroNo.ImageConverter.ImageToBase64String(RenroNo.CreateUserListReport.CustomLogo), Mht)
+
+        RenroNo.CreateUserListReport.CreateUserListReportInvoke(False, False, 2, Path.ChangeExtension(Report, "csv"))
+        Dim Csv = File.ReadAllLines(Path.ChangeExtension(Report, "csv"))
+        Assert.Equal(121, Csv.Length)
+        Assert.StartsWith("Anonymous User 0;Domain/Anonymous User 0;S-1-5-21-", Csv(1))
+    End Sub
+End Class
