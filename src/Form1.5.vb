@@ -313,4 +313,170 @@ Partial Public Class Form1
         TS_ProgressBar.Visible = False
 
     End Sub
+
+#Region "File and About menus"
+    Private Sub TSM_SaveReport_Click(sender As Object, e As EventArgs) Handles TSM_SaveReport.Click
+        If SaveFileDialog1.ShowDialog = DialogResult.OK Then
+            CreateReport.CreateTPDUReport(SaveFileDialog1.FileName)
+        End If
+    End Sub
+
+    Private Sub CollectSupportInformationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CollectSupportInformationToolStripMenuItem.Click
+        CollectSupportInformation.ShowDialog()
+    End Sub
+
+    Private Sub TSM_Close_Click(sender As Object, e As EventArgs) Handles TSM_Close.Click
+        Me.Close()
+    End Sub
+
+    Private Sub TSM_About_Click(sender As Object, e As EventArgs) Handles TSM_About.Click
+        TPDU_AboutBox.ShowDialog()
+    End Sub
+#End Region
+
+#Region "Version Information search"
+    ' Emulates placeholder text on Enter and Leave, as ShowTPPorts and TPUsers do.
+    Private Sub TB_Search_Enter(sender As Object, e As EventArgs) Handles TB_Search.Enter
+        If TB_Search.Text = VersionInformationDefaultSearchText Then
+            TB_Search.Text = ""
+            TB_Search.ForeColor = Color.Black
+        End If
+    End Sub
+
+    Private Sub TB_Search_Leave(sender As Object, e As EventArgs) Handles TB_Search.Leave
+        If TB_Search.Text = "" Then
+            TB_Search.Text = VersionInformationDefaultSearchText
+            TB_Search.ForeColor = Color.DimGray
+        End If
+    End Sub
+
+    Private Sub TB_Search_TextChanged(sender As Object, e As EventArgs) Handles TB_Search.TextChanged
+        ' Each keystroke restarts the one-shot timer, so the search runs 500 ms after the last
+        ' change.
+        TypeTimer.Interval = 500
+        TypeTimer.AutoReset = False
+        TypeTimer.Stop()
+        TypeTimer.Start()
+    End Sub
+
+    Private Sub TypeTimer_Elapsed(sender As Object, e As System.Timers.ElapsedEventArgs) Handles TypeTimer.Elapsed
+        If Me.InvokeRequired Then
+            ' Elapsed is raised on a thread-pool thread, so the search is marshalled to the UI thread.
+            Me.Invoke(New BeginSearchDelegate(AddressOf BeginSearch))
+        Else
+            BeginSearch()
+        End If
+    End Sub
+
+    Public Delegate Sub BeginSearchDelegate()
+
+    ''' <summary>
+    ''' Rebuilds LV_Version from the parallel version lists with the rows whose path matches the
+    ''' search text as a regular expression; an empty text matches every row. The placeholder that
+    ''' Leave puts back starts no search.
+    ''' </summary>
+    Private Sub BeginSearch()
+        If TB_Search.Text <> VersionInformationDefaultSearchText Then
+            LV_Version.BeginUpdate()
+            LV_Version.Items.Clear()
+            TB_Search.BackColor = Color.White
+            pb_VersionInfoWarning.Visible = False
+            label_VersionInfoWarning.Visible = False
+            Try
+                Dim regexObj As New System.Text.RegularExpressions.Regex(TB_Search.Text, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                For h As Integer = 0 To VersionInfo.FoundFileList.Count - 1
+                    If regexObj.IsMatch(VersionInfo.FoundFileList(h)) Then
+                        Dim item = New ListViewItem(VersionInfo.FoundFileList(h))
+                        item.SubItems.Add(VersionInfo.FileVersionList(h))
+                        item.SubItems.Add(VersionInfo.TimestampList(h))
+                        If VersionInfo.TPGL And Software.filter_TPGL.IsMatch(VersionInfo.FoundFileList(h)) Then
+                            item.ForeColor = Color.DarkOrange
+                        End If
+                        If VersionInfo.FoundFileList(h).Contains("Warning:") Then
+                            item.ImageIndex = 2
+                        End If
+                        LV_Version.Items.Add(item)
+                        item.Group = VersionInfo.LV_VersionGroupList(h)
+                    End If
+                Next
+            Catch ex As ArgumentException
+                ' The Regex constructor throws on an invalid pattern; the list stays empty while
+                ' the warning is shown.
+                TB_Search.BackColor = Color.MistyRose
+                pb_VersionInfoWarning.Visible = True
+                label_VersionInfoWarning.Visible = True
+            End Try
+            LV_Version.EndUpdate()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The Open File Location menu is offered only while a row is selected.
+    ''' </summary>
+    Private Sub LV_Version_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Version.MouseUp
+        If LV_Version.SelectedItems.Count = 0 Then
+            LV_Version.ContextMenuStrip = Nothing
+        Else
+            LV_Version.ContextMenuStrip = cms_OpenFileLocation
+        End If
+    End Sub
+#End Region
+
+#Region "Online Help"
+    Private Sub PB_Help_Click(sender As Object, e As EventArgs) Handles PB_Help.Click
+        Call OpenOnlineHelp()
+    End Sub
+
+    Private Sub Label_Help_Click(sender As Object, e As EventArgs) Handles Label_Help.Click
+        Call OpenOnlineHelp()
+    End Sub
+
+    Private Sub OpenOnlineHelp()
+        Process.Start("https://help.example/diagnostic-utility")
+    End Sub
+#End Region
+
+#Region "Elevated Privileges"
+    Private Sub btnElevatedPrivileges_Click(sender As Object, e As EventArgs) Handles btnElevatedPrivileges.Click
+        RunElevated("Logging")
+    End Sub
+
+    Private Sub btn_LicElevatedPrivileges_Click(sender As Object, e As EventArgs) Handles btn_LicElevatedPrivileges.Click
+        RunElevated("Licenses")
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program again as administrator with the switch of the tab the button is on, so
+    ''' the new instance opens that tab, and quits this one.
+    ''' </summary>
+    Private Sub RunElevated(ByVal TabSwitch As String)
+        Dim proc As New ProcessStartInfo
+        proc.UseShellExecute = True
+        proc.WorkingDirectory = Environment.CurrentDirectory
+        proc.FileName = Application.ExecutablePath
+        proc.Arguments = TabSwitch
+        proc.Verb = "runas"
+        Try
+            Process.Start(proc)
+        Catch ex As Win32Exception
+            ' The user refused the elevation, so this instance stays.
+            Return
+        End Try
+        Application.Exit()
+    End Sub
+#End Region
+
+    ''' <summary>
+    ''' A close during the scan is put off: the flag tells the worker, and RunWorkerCompleted closes
+    ''' the form again once the worker has finished.
+    ''' </summary>
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If RequestForCloseForm = False Then
+            RequestForCloseForm = True
+            If BackgroundWorker.IsBusy Then
+                BackgroundWorker.CancelAsync()
+                e.Cancel = True
+            End If
+        End If
+    End Sub
 End Class
