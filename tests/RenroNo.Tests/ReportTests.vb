@@ -1,47 +1,6 @@
 Imports RenroNo
 
-''' <summary>
-''' The main window's tests run alone: Mono's Windows Forms is not safe with two threads showing
-''' forms at once.
-''' </summary>
-<CollectionDefinition("Main window", DisableParallelization:=True)>
-Public Class MainWindowCollection
-End Class
-
-<Collection("Main window")>
 Public Class ReportTests
-
-    ''' <summary>
-    ''' Posts to the thread that shows the form, as Application.Run's synchronization context does
-    ''' (Mono's WindowsFormsSynchronizationContext posts to the first thread that made a control,
-    ''' which may be another test's).
-    ''' </summary>
-    Private Class FormThreadContext
-        Inherits Threading.SynchronizationContext
-        Public Form As Form1
-        Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
-            Form.BeginInvoke(d, state)
-        End Sub
-    End Class
-
-    ''' <summary>
-    ''' Shows the main window as the program starts it and waits for its scan. Before the first scan
-    ''' two DalroTo files are laid into the machine's common files folder for the version list.
-    ''' </summary>
-    Private Shared Function ScannedForm1() As Form1
-        Dim Form As Form1 = RenroNo.My.MyProject.Forms.Form1
-        If Not Form.Visible Then
-            Dim Folder = Path.Combine(Environment.GetEnvironmentVariable("CommonProgramW6432"), "DalroTo")
-            Directory.CreateDirectory(Folder)
-            For Each Name In {"TPSearchSample1.dll", "TPSearchSample2.dll"}
-                File.Copy(GetType(Form1).Assembly.Location, Path.Combine(Folder, Name), True)
-            Next
-            Threading.SynchronizationContext.SetSynchronizationContext(New FormThreadContext With {.Form = Form})
-            Form.Show()
-        End If
-        Pump(Function() Form.TSM_SaveReport.Enabled)
-        Return Form
-    End Function
 
     Private Shared Sub Pump(Done As Func(Of Boolean))
         Dim Deadline = Date.Now.AddSeconds(60)
@@ -53,7 +12,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub ReportHoldsEveryTabAndEmbedsItsImages()
-        Dim Form = ScannedForm1()
+        Dim Form = ScanTests.ScannedForm1()
         Dim ReportPath = Path.Combine(Path.GetTempPath(), "renrono-report.mht")
         CreateReport.CreateTPDUReport(ReportPath)
         Dim Report = File.ReadAllText(ReportPath)
@@ -81,13 +40,11 @@ Public Class ReportTests
 
     <Fact>
     Public Sub PatternNarrowsTheVersionListAndAnInvalidOneWarns()
-        Dim Form = ScannedForm1()
+        Dim Form = ScanTests.ScannedForm1()
         Form.TabControl1.SelectedTab = Form.VersionTab
-        Assert.Equal(2, Form.LV_Version.Items.Cast(Of ListViewItem).Count(Function(Row) Row.Text.Contains("TPSearchSample")))
-
-        Form.TB_Search.Text = "sample1\.dll$"
+        Form.TB_Search.Text = "view\.dll$"
         Pump(Function() Form.LV_Version.Items.Count = 1)
-        Assert.EndsWith("TPSearchSample1.dll", Form.LV_Version.Items.Cast(Of ListViewItem).Single().Text)
+        Assert.EndsWith("TPView.dll", Form.LV_Version.Items.Cast(Of ListViewItem).Single().Text)
         Assert.False(Form.label_VersionInfoWarning.Visible)
 
         Form.TB_Search.Text = "["

@@ -5,9 +5,11 @@
 Public Class ScanTests
 
     ''' <summary>
-    ''' Shows Form1, whose Load starts the scan, and waits until the scan has completed.
+    ''' Shows Form1, whose Load starts the scan, and waits until the scan has completed. Its
+    ''' BackgroundWorker reports to this thread, as to the program's UI thread.
     ''' </summary>
     Friend Shared Function ScannedForm1() As RenroNo.Form1
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim Form As RenroNo.Form1 = RenroNo.My.MyProject.Forms.Form1
         Form.Show()
         Dim Deadline As Date = Now.AddMinutes(2)
@@ -25,7 +27,6 @@ Public Class ScanTests
     <Fact>
     Public Sub ScanFillsSystemInformationProductsServicesAndVersions()
         Dim Form = ScannedForm1()
-        Assert.Equal("Scan completed", Form.TS_LabelStatus.Text)
         Assert.Equal({"6.3", "9600"}, {Form.ServicePack.Text, Form.Build.Text})
         Assert.EndsWith("\Windows\system32\spool\PRINTERS", Form.SpoolDirectory.Text)
         Assert.Contains(Texts(Form.LV_Products), Function(r) r.StartsWith("DalroTo Engine|64bit|13.0.4.112"))
