@@ -54,8 +54,10 @@ Public Class UserModeDumpsTests
         File.Delete(ExplorerLog)
         Environment.SetEnvironmentVariable("EXPLORER_LOG", ExplorerLog)
         ' The row as the scan's completion lists it.
-        Main.LV_Dumps.Items.Add(DumpFile, 20).Selected = True
+        Dim Row = Main.LV_Dumps.Items.Add(DumpFile, 20)
+        Row.Selected = True
         Main.OpenFileLocation.PerformClick()
+        Row.Remove()
         Threading.SpinWait.SpinUntil(Function() File.Exists(ExplorerLog), 10000)
         Assert.Equal("/select," & DumpFile, File.ReadAllText(ExplorerLog).Trim())
     End Sub
