@@ -42,6 +42,7 @@ Public Class LoggingTests
         Row(Form, "DalroTo Transport Service").Checked = True
         Form.btn_LoggingApply.PerformClick()
         Assert.Contains("value=""" & Form.TPLogDir & "\""", File.ReadAllText(NLogConfig))
+        Assert.Equal(RenroNo.My.Resources.NLog.Length, New FileInfo(Path.Combine(Path.GetDirectoryName(NLogConfig), "NLog.dll")).Length)
         Assert.Equal(Form.TPLogDir, Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\DalroTo").GetValue("TPDULogPath"))
         Assert.Equal("Enabled", Row(Form, "DalroTo Transport Service").SubItems(2).Text)
 
