@@ -19,4 +19,4 @@ else
 fi
 cd "$ROOT/src/bin/Debug/net48"
 mapfile -t VARS < "$MACHINE/env"
-exec env "${VARS[@]}" PATH="$ROOT/stubs/bin:$PATH" mono RenroNo.exe "$@"
+exec env "${VARS[@]}" PATH="$ROOT/stubs/bin:$MACHINE/bin:$PATH" mono RenroNo.exe "$@"

@@ -12,4 +12,4 @@ bash "$ROOT/stubs/ldap/start-ldap.sh" --generate-users > "$MACHINE/users.ldif"
 bash "$ROOT/stubs/ldap/start-ldap.sh" --ldif "$MACHINE/users.ldif" "$MACHINE/ldap" $PORT >/dev/null
 trap 'bash "$ROOT/stubs/ldap/start-ldap.sh" --stop "$MACHINE/ldap"' EXIT
 mapfile -t VARS < "$MACHINE/env"
-env "${VARS[@]}" PATH="$ROOT/stubs/bin:$PATH" LDAP_DATA="$MACHINE/ldap" RENRONO_MACHINE="$MACHINE" xvfb-run -a dotnet test "$ROOT/tests/RenroNo.Tests" "$@"
+env "${VARS[@]}" PATH="$ROOT/stubs/bin:$MACHINE/bin:$PATH" LDAP_DATA="$MACHINE/ldap" RENRONO_MACHINE="$MACHINE" xvfb-run -a dotnet test "$ROOT/tests/RenroNo.Tests" "$@"

@@ -4,6 +4,7 @@
 #   DEST/registry  the machine hive (Mono's registry format), for MONO_REGISTRY_PATH
 #   DEST/C         the system drive: Windows, Program Files, ProgramData, Users
 #   DEST/wmi       the WMI repository of the System.Management stand-in, for WMI_REPOSITORY
+#   DEST/bin       links that take the URLs the program opens to the browser stand-in
 # @MACHINE@ in registry values and WMI data stands for DEST/C. An existing DEST is kept as it is.
 set -e
 HERE="$(cd "$(dirname "$0")" && pwd)"
@@ -14,6 +15,12 @@ if [ ! -e "$DEST/env" ]; then
     cp -r "$HERE/wmi" "$DEST/wmi"
     find "$DEST/C" -name .keep -delete
     find "$DEST/registry" "$DEST/wmi" -type f -exec sed -i "s|@MACHINE@|$DEST/C|g" {} +
+    # Mono starts a URL as a program found on PATH: each address the program opens becomes a
+    # link to the browser stand-in in DEST/bin.
+    for URL in $(grep -ho 'Process.Start("https\?://[^"]*")' "$HERE/../../src/"*.vb | cut -d'"' -f2); do
+        mkdir -p "$(dirname "$DEST/bin/$URL")"
+        ln -sf "$HERE/../bin/browser" "$DEST/bin/$URL"
+    done
     C="$DEST/C"
     cat > "$DEST/env" <<ENV
 MONO_REGISTRY_PATH=$DEST/registry
