@@ -585,13 +585,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The Open File Location menu is offered only while a row is selected.
+    ''' The Open File Location menu is offered only while a row of the list is selected.
     ''' </summary>
-    Private Sub LV_Dumps_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Dumps.MouseUp
-        If LV_Dumps.SelectedItems.Count = 0 Then
-            LV_Dumps.ContextMenuStrip = Nothing
+    Private Sub LV_Dumps_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Dumps.MouseUp, LV_Version.MouseUp
+        Dim List As ListView = CType(sender, ListView)
+        If List.SelectedItems.Count = 0 Then
+            List.ContextMenuStrip = Nothing
         Else
-            LV_Dumps.ContextMenuStrip = cms_OpenFileLocation
+            List.ContextMenuStrip = cms_OpenFileLocation
         End If
     End Sub
 

@@ -409,17 +409,6 @@ Partial Public Class Form1
             LV_Version.EndUpdate()
         End If
     End Sub
-
-    ''' <summary>
-    ''' The Open File Location menu is offered only while a row is selected.
-    ''' </summary>
-    Private Sub LV_Version_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Version.MouseUp
-        If LV_Version.SelectedItems.Count = 0 Then
-            LV_Version.ContextMenuStrip = Nothing
-        Else
-            LV_Version.ContextMenuStrip = cms_OpenFileLocation
-        End If
-    End Sub
 #End Region
 
 #Region "Online Help"
