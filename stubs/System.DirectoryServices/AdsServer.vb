@@ -232,32 +232,6 @@ Namespace System.DirectoryServices
                     hresult = &H80072030 : message = "There is no such object on the server."
                 Case LdapException.SERVER_DOWN, LdapException.CONNECT_ERROR
                     hresult = &H8007203A : message = "The server is not operational."
-                Case LdapException.INSUFFICIENT_ACCESS_RIGHTS
-                    hresult = &H80070005 : message = "Access is denied."
-                Case LdapException.INVALID_CREDENTIALS
-                    hresult = &H8007052E : message = "The user name or password is incorrect."
-                Case LdapException.UNWILLING_TO_PERFORM
-                    hresult = &H80072035 : message = "The server is unwilling to process the request."
-                Case LdapException.NO_SUCH_ATTRIBUTE, LdapException.UNDEFINED_ATTRIBUTE_TYPE
-                    hresult = &H8007200A : message = "The specified directory service attribute or value does not exist."
-                Case LdapException.INVALID_ATTRIBUTE_SYNTAX
-                    hresult = &H8007200B : message = "The attribute syntax specified to the directory service is invalid."
-                Case LdapException.ATTRIBUTE_OR_VALUE_EXISTS
-                    hresult = &H8007200D : message = "The specified directory service attribute or value already exists."
-                Case LdapException.CONSTRAINT_VIOLATION
-                    hresult = &H8007202F : message = "A constraint violation occurred."
-                Case LdapException.OBJECT_CLASS_VIOLATION
-                    hresult = &H80072014 : message = "The requested operation did not satisfy one or more constraints associated with the class of the object."
-                Case LdapException.NOT_ALLOWED_ON_NONLEAF
-                    hresult = &H80072015 : message = "The operation cannot be performed on a non-leaf object."
-                Case LdapException.ENTRY_ALREADY_EXISTS
-                    hresult = &H80071392 : message = "The object already exists."
-                Case LdapException.SIZE_LIMIT_EXCEEDED
-                    hresult = &H80072023 : message = "The size limit for this request was exceeded."
-                Case LdapException.TIME_LIMIT_EXCEEDED
-                    hresult = &H80072022 : message = "The time limit for this request was exceeded."
-                Case LdapException.INVALID_DN_SYNTAX
-                    hresult = &H80072032 : message = "An invalid dn syntax has been specified."
                 Case LdapException.FILTER_ERROR
                     Return New ArgumentException("The search filter is invalid.", ex)
                 Case Else
