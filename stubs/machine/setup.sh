@@ -1,6 +1,7 @@
 #!/bin/bash
 # Stand-in for a Windows machine (non-Windows runs only): lays out a working copy of the baseline
-# machine in DEST and writes DEST/env, the Windows environment variables as NAME=VALUE lines.
+# machine in DEST and writes DEST/env, the Windows environment variables as NAME=VALUE lines
+# (those Windows gives a 32-bit process, as the program is built, on 64-bit Windows).
 #   DEST/registry  the machine hive (Mono's registry format), for MONO_REGISTRY_PATH
 #   DEST/C         the system drive: Windows, Program Files, ProgramData, Users
 #   DEST/wmi       the WMI repository of the System.Management stand-in, for WMI_REPOSITORY
@@ -40,6 +41,7 @@ ProgramData=$C/ProgramData
 USERPROFILE=$C/Users/Administrator
 APPDATA=$C/Users/Administrator/AppData/Roaming
 LOCALAPPDATA=$C/Users/Administrator/AppData/Local
-PROCESSOR_ARCHITECTURE=AMD64
+PROCESSOR_ARCHITECTURE=x86
+PROCESSOR_ARCHITEW6432=AMD64
 ENV
 fi

@@ -27,7 +27,7 @@ Public Class ScanTests
     <Fact>
     Public Sub ScanFillsSystemInformationProductsServicesAndVersions()
         Dim Form = ScannedForm1()
-        Assert.Equal({"6.3", "9600"}, {Form.ServicePack.Text, Form.Build.Text})
+        Assert.Equal({"6.3", "9600", "AMD64"}, {Form.ServicePack.Text, Form.Build.Text, Form.Architecture.Text})
         Assert.EndsWith("\Windows\system32\spool\PRINTERS", Form.SpoolDirectory.Text)
         Assert.Contains(Texts(Form.LV_Products), Function(r) r.StartsWith("DalroTo Engine|64bit|13.0.4.112"))
         Assert.Contains("DalroTo Transport Service|Running", Texts(Form.LV_Services).Select(Function(r) r.Substring(0, r.LastIndexOf("|"))))
