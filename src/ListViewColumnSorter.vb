@@ -1,5 +1,6 @@
 ''' <summary>
-''' Sorts the rows of a ListView by the text of the column SortColumn, in the direction Order.
+''' Sorts the rows of a ListView by the column SortColumn, in the direction Order: two cells as
+''' numbers when both are numbers, as dates when both are dates, else as text.
 ''' With SortOrder.None the rows keep their order.
 ''' </summary>
 Public Class ListViewColumnSorter
@@ -15,6 +16,13 @@ Public Class ListViewColumnSorter
         Dim TextX As String = If(SortColumn < ItemX.SubItems.Count, ItemX.SubItems(SortColumn).Text, String.Empty)
         Dim TextY As String = If(SortColumn < ItemY.SubItems.Count, ItemY.SubItems(SortColumn).Text, String.Empty)
         Dim Result As Integer = String.Compare(TextX, TextY, StringComparison.CurrentCultureIgnoreCase)
+        ' Numbers are tried first, as Date.TryParse also takes a number such as "1.5" for a date.
+        Dim NumberX, NumberY As Double, DateX, DateY As Date
+        If Double.TryParse(TextX, Globalization.NumberStyles.Float, Nothing, NumberX) And Double.TryParse(TextY, Globalization.NumberStyles.Float, Nothing, NumberY) Then
+            Result = NumberX.CompareTo(NumberY)
+        ElseIf Date.TryParse(TextX, DateX) And Date.TryParse(TextY, DateY) Then
+            Result = DateX.CompareTo(DateY)
+        End If
 
         If Order = SortOrder.Ascending Then
             Return Result

@@ -470,10 +470,12 @@ Public Class TPUsers
                     Usercounter += 1
 
                     ' IsFiltered only decides whether TPUserFilter is applied. The three
-                    ' checkboxes are applied below in any case.
+                    ' checkboxes are applied in any case, before the page range, so a hidden user
+                    ' takes no place on a page and no count.
                     If IsFiltered Then
                         If Not TPUserFilter.TPUserIsMatchFilter(TempTPUser) Then Continue For
                     End If
+                    If If(TempTPUser.ADSI_IsTPEnabled Or TempTPUser.ADSI_IsTPMPEnabled, CB_EnabledUsers, If(TempTPUser.ADSI_IsUserRemoved, CB_BlockedUsers, CB_DisabledUsers)).CheckState = CheckState.Unchecked Then Continue For
 
                     ' 100 rows per page. A matching user is shown only after 100 × (PageCurrent −
                     ' 1) matches have been passed and while fewer than 100 rows are on the page.
@@ -725,15 +727,20 @@ Public Class TPUsers
                     Call Licenses.GetLicBlockedCount()
 
                     ' At or above the limit, enabling is refused unless the user's stored enabled
-                    ' date equals today. Exit Sub also skips the remaining selected users.
+                    ' date equals today. Exit For also skips the remaining selected users, and the
+                    ' counts then show the users enabled before.
                     Dim LicenseLimitReached As Boolean = Licenses.LicUsedCount >= Licenses.LicOverallCount
                     Dim ReferenceDay As Date = result.ADSI_EnabledDate
                     Dim NowDay As Date = DateTime.Now
 
                     If LicenseLimitReached And ReferenceDay <> NowDay.Date Then
                         MsgBox("Not enough free licenses available!", vbInformation, "Not enough licenses.")
-                        Exit Sub
+                        Exit For
                     End If
+
+                    ' A user that held no licence takes one, so the next enable sees it counted.
+                    If Not (result.ADSI_ISLicBlocked Or result.ADSI_IsTPEnabled Or result.ADSI_IsTPMPEnabled) Then Licenses.LicUsedCount += 1
+                    Label_LicensesUsedValue.Text = Licenses.LicUsedCount
 
                     Dim directoryobject As DirectoryEntry = New DirectoryEntry(LdapUser.Path)
                     directoryobject.Properties("dalroto-tpuserenabled").Value = True

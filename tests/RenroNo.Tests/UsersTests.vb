@@ -66,7 +66,7 @@ Public Class UsersTests
     End Sub
 
     <Fact>
-    Public Sub EnablingIsRefusedWhenEveryLicenceIsUsed()
+    Public Sub EnablingIsRefusedOnceAnEnableTakesTheLastLicence()
         Dim Form = UsersWindow()
         Dim Usage = Path.Combine(Environment.GetEnvironmentVariable("WMI_REPOSITORY"), "localhost", "root", "DalroTo", "DalroTo_LicenseUsage.txt")
         Dim Granted = File.ReadAllText(Usage)
@@ -77,18 +77,46 @@ Public Class UsersTests
                                     Dim Box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Text = "Not enough licenses.")
                                     If Box IsNot Nothing Then Refusal = Box.Text : Box.Close()
                                 End Sub
+        ' Two users without a licence selected at once.
+        Dim First = NeverEnabledUser(Form)
+        Dim Second = Form.TPUserList.First(Function(u) u.ADSI_UserStatus = 4 And u.ADSI_EnabledDate = Date.MinValue And Not u.ADSI_IsUserRemoved And u IsNot First)
+        Form.LV_LicUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Tag = Second.ADSI_ObjectID).Selected = True
         Try
-            ' The license server now grants exactly the 84 licences in use.
-            File.WriteAllText(Usage, Granted.Replace("OverallLicenses:sint32=100", "OverallLicenses:sint32=84"))
-            Dim User = NeverEnabledUser(Form)
+            ' The license server grants one licence more than the 84 in use: the first enable takes it.
+            File.WriteAllText(Usage, Granted.Replace("OverallLicenses:sint32=100", "OverallLicenses:sint32=85"))
             Form.TSMEnableSelectedUsers.PerformClick()
-            Assert.Equal("Not enough licenses.", Refusal)
-            Assert.Equal("FALSE", DirectoryValue(User))
-            Assert.False(User.ADSI_IsTPEnabled)
+            Assert.Equal({"Not enough licenses.", "85", "Enabled Users: 73"}, {Refusal, Form.Label_LicensesUsedValue.Text, Form.TS_SL_EnabledCount.Text})
+            Assert.Equal({"FALSE", "TRUE"}, {DirectoryValue(First), DirectoryValue(Second)}.OrderBy(Function(v) v))
         Finally
             Closer.Dispose()
             File.WriteAllText(Usage, Granted)
+            ' Disabling writes both users back as the other tests expect them.
+            Form.TSMDisableSelectedUsers.PerformClick()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub UsersHiddenByAStateBoxTakeNoPlaceOnAnyPage()
+        Dim Form = UsersWindow()
+        Form.CB_BlockedUsers.Checked = False
+        Try
+            Assert.Equal({"100", "Page 1 of 2", "Users: 1 - 100 of 108", "Removed Users: 0"},
+                         {Form.LV_LicUsers.Items.Count.ToString(), Form.Label_Page.Text, Form.TS_StatusLabelOverallItems.Text, Form.TS_SL_BlockedCount.Text})
+            Form.btn_PageNext.PerformClick()
+            Assert.Equal({"8", "Page 2 of 2", "Users: 101 - 108 of 108", "Enabled Users: 72", "Disabled Users: 36", "Removed Users: 0"},
+                         {Form.LV_LicUsers.Items.Count.ToString(), Form.Label_Page.Text, Form.TS_StatusLabelOverallItems.Text, Form.TS_SL_EnabledCount.Text, Form.TS_SL_DisabledCount.Text, Form.TS_SL_BlockedCount.Text})
+        Finally
+            Form.CB_BlockedUsers.Checked = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DateEnabledColumnSortsByDate()
+        Dim Form = UsersWindow()
+        Dim ColumnClick = GetType(RenroNo.TPUsers).GetMethod("LV_LicUsers_ColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        ColumnClick.Invoke(Form, {Form.LV_LicUsers, New ColumnClickEventArgs(5)})
+        Dim Dates = Form.LV_LicUsers.Items.Cast(Of ListViewItem).Where(Function(i) i.SubItems(5).Text <> "").Select(Function(i) CDate(i.SubItems(5).Text)).ToList()
+        Assert.Equal(Dates.OrderBy(Function(d) d), Dates)
     End Sub
 
     <Fact>
