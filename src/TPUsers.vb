@@ -727,15 +727,14 @@ Public Class TPUsers
                     Call Licenses.GetLicBlockedCount()
 
                     ' At or above the limit, enabling is refused unless the user's stored enabled
-                    ' date equals today. Exit For also skips the remaining selected users, and the
-                    ' counts then show the users enabled before.
+                    ' date equals today. Exit Sub also skips the remaining selected users.
                     Dim LicenseLimitReached As Boolean = Licenses.LicUsedCount >= Licenses.LicOverallCount
                     Dim ReferenceDay As Date = result.ADSI_EnabledDate
                     Dim NowDay As Date = DateTime.Now
 
                     If LicenseLimitReached And ReferenceDay <> NowDay.Date Then
                         MsgBox("Not enough free licenses available!", vbInformation, "Not enough licenses.")
-                        Exit For
+                        Exit Sub
                     End If
 
                     ' A user that held no licence takes one, so the next enable sees it counted.
