@@ -425,6 +425,17 @@ Partial Public Class Form1
         ShowTPPorts.Show()
     End Sub
 
+    Private Sub LLabel_ShowAllUpdates_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LLabel_ShowAllUpdates.LinkClicked
+        HotfixOverview.LV_HotfixOverview.Items.Clear()
+        For Each hotfix As MSHotFix In MSHotFixes.HFCollection
+            Dim HFItem As New ListViewItem(hotfix.HFID)
+            HFItem.SubItems.Add(hotfix.HFDescription)
+            HFItem.SubItems.Add(hotfix.HFInstalledOn)
+            HotfixOverview.LV_HotfixOverview.Items.Add(HFItem)
+        Next
+        HotfixOverview.Show()
+    End Sub
+
     ''' <summary>
     ''' Lists the matching Windows services and records their install flags, image paths and some
     ''' start states in Software and in this form's fields.

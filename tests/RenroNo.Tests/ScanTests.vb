@@ -87,4 +87,34 @@ Public Class ScanTests
         Assert.Empty(RenroNo.MSHotFixes.HFCollection)
         Assert.StartsWith("Error: [GetHotFixes]", RenroNo.My.MyProject.Forms.Form1.TS_TPLoggingError.Text)
     End Sub
+
+    <Fact>
+    Public Sub ShowAllUpdatesListsTheInstalledHotfixes()
+        Dim Link = ScannedForm1().LLabel_ShowAllUpdates
+        ' An earlier test may have emptied the list the scan read.
+        RenroNo.MSHotFixes.GetHotFixes()
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Link, {New LinkLabelLinkClickedEventArgs(Link.Links(0))})
+        Dim Overview = RenroNo.My.MyProject.Forms.HotfixOverview
+        Assert.True(Overview.Visible)
+        Assert.Equal({"KB2493115|Hotfix|3/14/2016", "KB2647753|Update|3/14/2016", "KB976902|Update|11/21/2010"}, Texts(Overview.LV_HotfixOverview))
+        Overview.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductAfterAnUnreadableUninstallKeyKeepsItsOwnVersion()
+        Dim Form = ScannedForm1()
+        Dim Uninstall = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall", True)
+        Uninstall.CreateSubKey("{00000000-bad0-0000-0000-000000000000}").SetValue("DisplayName", New Byte() {68, 84}, Microsoft.Win32.RegistryValueKind.Binary)
+        Try
+            RenroNo.Software.GetSoftware()
+            Dim Rows = Texts(Form.LV_Products)
+            Assert.Contains(Rows, Function(r) r.StartsWith("Conversion from type 'Byte()'"))
+            ' The 32-bit pass lists the engine after the 64-bit pass's error row.
+            Assert.Contains(Rows, Function(r) r.StartsWith("DalroTo Engine|32bit|13.0.4.112|"))
+            Assert.All(Rows, Sub(r) Assert.Equal(3, r.Count(Function(c) c = "|"c)))
+        Finally
+            Uninstall.DeleteSubKeyTree("{00000000-bad0-0000-0000-000000000000}")
+            RenroNo.Software.GetSoftware()
+        End Try
+    End Sub
 End Class
