@@ -23,12 +23,16 @@ Public Class SelectProcesses
         Dim uniqueProcessNames As New List(Of String)
         ' Duplicate check for instanced processes
         For Each tmpprocess As Process In processes
-            If Not uniqueProcessNames.Contains(tmpprocess.ProcessName) Then
-                uniqueProcessNames.Add(tmpprocess.ProcessName)
-                ' ProcessName has no extension; ".exe" is appended because the registry keys are
-                ' named by image file name.
-                LV_SelectProcess.Items.Add(tmpprocess.ProcessName & ".exe", 15)
-            End If
+            Try
+                If Not uniqueProcessNames.Contains(tmpprocess.ProcessName) Then
+                    uniqueProcessNames.Add(tmpprocess.ProcessName)
+                    ' ProcessName has no extension; ".exe" is appended because the registry keys are
+                    ' named by image file name.
+                    LV_SelectProcess.Items.Add(tmpprocess.ProcessName & ".exe", 15)
+                End If
+            Catch ex As InvalidOperationException
+                ' The process has ended since GetProcesses, so it has no name to list.
+            End Try
         Next
         LV_SelectProcess.Sorting = SortOrder.Ascending
         btn_SelectProcessAdd.Enabled = False
