@@ -132,7 +132,13 @@ Public Class CollectSupportInformation
         BackgroundWorker_Collect.ReportProgress(66, "Collecting...")
 
         If (CB_EventLogs.Checked) Then
-            CollectTPDiagnosticsInvoke()
+            Try
+                CollectTPDiagnosticsInvoke()
+            Catch ex As Exception When TypeOf ex.GetBaseException() Is TypeLoadException
+                ' Without System.Diagnostics.Eventing.Reader (Mono, whose Invoke wraps the TypeLoadException) there is
+                ' no export; the ZIP goes on without it.
+                Console.WriteLine(ex.ToString)
+            End Try
         End If
 
         BackgroundWorker_Collect.ReportProgress(99, "Collecting...")
