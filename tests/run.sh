@@ -4,10 +4,11 @@ set -e
 ROOT="$(cd "$(dirname "$0")/.." && pwd)"
 MACHINE="$(mktemp -d /tmp/renrono-test.XXXXXX)"
 bash "$ROOT/stubs/machine/setup.sh" "$MACHINE"
-# The tests' own directory listens on a free port from 3899 on, which the test machine's registry names.
+# The tests' own directory listens on a free port from 3899 on, which the test machine's registry names
+# (LDAPPort, and LicenseServerPort for the License Server).
 PORT=3899
 while (exec 3<>/dev/tcp/127.0.0.1/$PORT) 2>/dev/null; do PORT=$((PORT + 1)); done
-sed -i "s/>3890</>$PORT</" "$MACHINE/registry/LocalMachine/software/dalroto/cclucs/values.xml"
+sed -i "s/>3890</>$PORT</" "$MACHINE/registry/LocalMachine/software/dalroto/cclucs/values.xml" "$MACHINE/registry/LocalMachine/software/dalroto/licensing/values.xml"
 bash "$ROOT/stubs/ldap/start-ldap.sh" --generate-users > "$MACHINE/users.ldif"
 bash "$ROOT/stubs/ldap/start-ldap.sh" --ldif "$MACHINE/users.ldif" "$MACHINE/ldap" $PORT >/dev/null
 trap 'bash "$ROOT/stubs/ldap/start-ldap.sh" --stop "$MACHINE/ldap"' EXIT

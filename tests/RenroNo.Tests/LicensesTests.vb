@@ -28,6 +28,24 @@ Public Class LicensesTests
     End Sub
 
     <Fact>
+    Public Sub SyncWritesTheLicenseServersKeysAndShowsTheirTime()
+        Dim Form = ScanTests.ScannedForm1()
+        Form.TabControl1.SelectedTab = Form.LicensesTab
+        Form.btn_LSSync.PerformClick()
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Form.btn_LSSync.Enabled Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.Equal({"DTE-50U-7KQ2M-R8XW4-HN3PV;R-4471-2290-8815;A-93KD-22LX-71QP;19700101000000.000000+000",
+                      "DTE-25U-3MZ8P-Q1VB6-WT5KD;R-4471-2290-9032;;20270301000000.000000+000",
+                      "DMP-SUB-6YT3R-E2WQ9-P0LK8;subscription;;20280101000000.000000+000",
+                      "TLUS-25U-8HF2K-L0PQ3-ZX7NB;R-5120-0034-1177;A-77HG-10PL-39XC;20271001000000.000000+000",
+                      "TLUS-10U-2BN7C-KD4RS-9QW1E;R-5120-0034-0561;A-12JK-88ZU-40MN;20260701000000.000000+000"}, File.ReadAllLines(Licenses.LicenseFile))
+        Assert.Equal(CStr(File.GetLastWriteTime(Licenses.LicenseFile)), Form.Label_LastSyncValue.Text)
+    End Sub
+
+    <Fact>
     Public Sub OnlyAnOpenPortMakesTheLicenseServerReachable()
         Dim Key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\DalroTo\Licensing")
         Dim Port = Key.GetValue("LicenseServerPort")

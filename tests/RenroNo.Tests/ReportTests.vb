@@ -56,4 +56,31 @@ Public Class ReportTests
         Pump(Function() Form.LV_Version.Items.Count > 1)
         Assert.False(Form.label_VersionInfoWarning.Visible)
     End Sub
+
+    <Fact>
+    Public Sub SupportInformationWithItsDefaultChoicesHoldsTheReportAndTheLogFiles()
+        Dim Form = ScanTests.ScannedForm1()
+        ' The test machine's log folder, which another test may have moved.
+        Form.TPLogDir = Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\Logs"
+        Dim Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim Dialog As CollectSupportInformation = RenroNo.My.MyProject.Forms.CollectSupportInformation
+        Dialog.SaveFileDialog.InitialDirectory = Folder
+        ' Presses Collect once, then Save in the dialog that asks where the ZIP goes.
+        Dim Collected = False
+        Dim Clicker As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler Clicker.Tick, Sub()
+                                     If Dialog.Visible And Not Collected Then Collected = True : Dialog.Btn_Collect.PerformClick()
+                                     Dim SaveAs = Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(F) F.GetType().Name = "DialogForm")
+                                     If SaveAs IsNot Nothing Then SaveAs.AcceptButton.PerformClick()
+                                 End Sub
+        Form.CollectSupportInformationToolStripMenuItem.PerformClick()
+        Clicker.Dispose()
+
+        Using Zip As New IO.Compression.ZipArchive(File.OpenRead(Directory.GetFiles(Folder).Single()))
+            Dim Names = Zip.Entries.Select(Function(Entry) Entry.Name).OrderBy(Function(Name) Name).ToList()
+            Dim Report = Names.Single(Function(Name) Name.EndsWith(".mht"))
+            Assert.Contains(Form.ComputerName.Text, New StreamReader(Zip.GetEntry(Report).Open()).ReadToEnd())
+            Assert.Equal(Directory.GetFiles(Form.TPLogDir).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(Name) Name), Names.Where(Function(Name) Name <> Report))
+        End Using
+    End Sub
 End Class

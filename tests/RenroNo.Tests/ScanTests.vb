@@ -53,6 +53,20 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub ClosingDuringTheScanIsPutOffUntilItHasEnded()
+        Dim Form = ScannedForm1()
+        Form.TSM_Rescan.PerformClick()
+        Form.Close()
+        Assert.True(Form.Visible And Not Form.TSM_Rescan.Enabled)
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Form.IsDisposed Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(Form.IsDisposed And Form.TSM_Rescan.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub RecommendedUpdatesFollowTheServicingPackages()
         Dim Rows = Texts(ScannedForm1().LV_Hotfixes)
         Assert.Equal(2, Rows.Length)
