@@ -587,6 +587,8 @@ Partial Public Class Form1
 
             If IsThinmonInstalled = True Or IsTPWPMonInstalled = True Or IsTPVMMonInstalled = True Or IsTPFMSMonInstalled = True Then
 
+                ' The ports that ShowTPPorts lists belong to this monitor, so its tab comes back.
+                If Not TabControl1.TabPages.Contains(DalroToConfigurationTab) Then TabControl1.TabPages.Add(DalroToConfigurationTab)
                 LVI.Group = LVLogGroup_Available
                 LVI.SubItems.Add(HTComponents.Item("Thinmon"), CorporateColor, Color.White, Form1.DefaultFont)
                 If CInt(HTDebugValues.Item(TPModuleList(0))) > 0 Or CInt(HTDebugValues.Item(TPModuleList(7))) > 0 Or

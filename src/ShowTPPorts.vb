@@ -197,6 +197,7 @@ Public Class ShowTPPorts
     Private Sub btn_Connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Connect.Click
         ServerAddress = TB_ServerAddress.Text
         TPPorts.GetTPPorts(ServerAddress)
+        Me.AddTPPorts(ServerAddress)
     End Sub
 
     Private Sub CB_IsMSCluster_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CB_IsMSCluster.CheckedChanged
@@ -260,13 +261,8 @@ Public Class ShowTPPorts
             Else
                 Me.CB_BandwidthControl.Checked = False
             End If
-            'Set Bandwidth Value to textbox and to TrackBar
+            'Set Bandwidth Value to textbox, which moves the TrackBar when in range (TB_Bandwidth_TextChanged)
             Me.TB_Bandwidth.Text = TPPort.Bandwidth
-            ' TrackBar.Value must stay within 1..10000 or the TrackBar throws. CInt rounds to
-            ' even, so 2500 / 1000 gives 2 and 256000 / 1000 gives 256. The TB_Bandwidth text set
-            ' just above has already moved the slider through TB_Bandwidth_TextChanged when it was
-            ' in range, and this line overrides that.
-            Me.TrackBar_Bandwidth.Value = CInt(TPPort.Bandwidth / 1000)
 
             'Encrypt Print Data setting is set if neccessary
             Me.CB_UseEncryption.Checked = TPPort.UseEncryption

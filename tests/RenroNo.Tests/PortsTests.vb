@@ -1,21 +1,29 @@
-Imports RenroNo
-
 Public Class PortsTests
 
     <Fact>
-    Public Sub PortsOfThePrintServerAreListedByName()
-        ' The button sits on the tab that Form1_Load removes, so its handler is called directly.
-        GetType(Form1).GetMethod("btn_ShowTPPorts_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(RenroNo.My.MyProject.Forms.Form1, {Nothing, EventArgs.Empty})
-        Dim Form As ShowTPPorts = RenroNo.My.MyProject.Forms.ShowTPPorts
-        Application.DoEvents()
-        Dim Rows = Form.LV_TPPorts.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text & "|" & i.SubItems(2).Text).ToArray()
-        Assert.Equal({"ThinPort:|TCP/IP|1024", "ThinPort_LPD:|LPD|Disabled", "TPVC_Gateway:|VCG|Disabled"}, Rows)
+    Public Sub ConnectListsThePortsOfAnotherServer()
+        RenroNo.TPPorts.GetTPPorts()
+        Dim Form As RenroNo.ShowTPPorts = RenroNo.My.MyProject.Forms.ShowTPPorts
+        Form.Show()
+        Form.CB_IsMSCluster.Checked = True
+        Form.TB_ServerAddress.Text = "clusternode1"
+        Form.btn_Connect.PerformClick()
+        Assert.Equal({"ClusterPort1:"}, Form.LV_TPPorts.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
         Form.Close()
     End Sub
 
     <Fact>
-    Public Sub PortsOfAnotherServerAreRead()
-        TPPorts.GetTPPorts("clusternode1")
-        Assert.Equal("ClusterPort1:", TPPorts.TPPortCollection.Single().Name)
+    Public Sub SelectingEachPortSetsItsSettings()
+        RenroNo.TPPorts.GetTPPorts()
+        Dim Form As RenroNo.ShowTPPorts = RenroNo.My.MyProject.Forms.ShowTPPorts
+        Form.Show()
+        Dim Settings As New List(Of String)
+        For Each Item As ListViewItem In Form.LV_TPPorts.Items
+            Item.Selected = True
+            Settings.Add(String.Join("|", Form.RB_ProtocolTCP.Checked, Form.RB_ProtocolLPD.Checked, Form.RB_ProtocolVCG.Checked, Form.TrackBar_PackageSize.Value, Form.TB_Bandwidth.Text, Form.TrackBar_Bandwidth.Value))
+            Item.Selected = False
+        Next
+        Assert.Equal({"True|False|False|2|1024|1024", "False|True|False|1|0|1024", "False|False|True|1|0|1024"}, Settings)
+        Form.Close()
     End Sub
 End Class

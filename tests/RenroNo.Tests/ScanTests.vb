@@ -71,6 +71,18 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub PortMonitorBringsTheConfigurationTabWhoseButtonListsThePorts()
+        Dim Form = ScannedForm1()
+        Assert.Contains(Form.DalroToConfigurationTab, Form.TabControl1.TabPages.Cast(Of TabPage))
+        Form.TabControl1.SelectedTab = Form.DalroToConfigurationTab
+        Form.btn_ShowTPPorts.PerformClick()
+        Dim Ports As RenroNo.ShowTPPorts = RenroNo.My.MyProject.Forms.ShowTPPorts
+        Dim Rows = Ports.LV_TPPorts.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text & "|" & i.SubItems(2).Text).ToArray()
+        Assert.Equal({"ThinPort:|TCP/IP|1024", "ThinPort_LPD:|LPD|Disabled", "TPVC_Gateway:|VCG|Disabled"}, Rows)
+        Ports.Close()
+    End Sub
+
+    <Fact>
     Public Sub InstalledHotfixesComeFromWMIAndAMissingRepositoryLeavesNone()
         RenroNo.MSHotFixes.GetHotFixes()
         Dim HF = RenroNo.MSHotFixes.HFCollection.Single(Function(h) h.HFID = "KB2493115")
