@@ -1,11 +1,10 @@
 Public Class UserModeDumpsTests
 
     ''' <summary>
-    ''' Form1 on the User-Mode Dumps tab. The tests do not wait for the scan that showing it starts.
+    ''' The scanned Form1 on the User-Mode Dumps tab; a scan still running would refill the lists.
     ''' </summary>
     Private Shared Function ShowUserModeDumpsTab() As RenroNo.Form1
-        Dim Main = RenroNo.My.MyProject.Forms.Form1
-        Main.Show()
+        Dim Main = ScanTests.ScannedForm1()
         Main.TabControl1.SelectedTab = Main.UserModeDumpsTab
         Return Main
     End Function
