@@ -3,7 +3,8 @@
 '
 ' Services are the keys under HKLM\SYSTEM\CurrentControlSet\Services, as on Windows: a key is a
 ' service when its Type value has a Win32 service bit (&H10 own process, &H20 shared process);
-' DisplayName, Start (2 = automatic, 4 = disabled) and DependOnService are read from it. Two
+' DisplayName, Start (2 = automatic, 4 = disabled) and DependOnService are read from it. A driver
+' (Type 1 or 2) named in DependOnService exists and counts as running; it is no service. Two
 ' values under a service key belong to this stand-in:
 '   StandInStatus  DWORD, the service's ServiceControllerStatus. Start and Stop write it, so the
 '                  state lasts across calls and processes. Absent: Running when Start is 2,
@@ -154,8 +155,9 @@ Namespace System.ServiceProcess
                     Return New Win32Exception(1058, "The service cannot be started, either because it is disabled or because it has no enabled devices associated with it.")
                 End If
             End Using
-            ' A name starting with "+" is a load order group, which this stand-in does not keep.
-            For Each dependency In ReadDependOnService(name).Where(Function(d) d <> "" AndAlso Not d.StartsWith("+"))
+            ' A name starting with "+" is a load order group, which this stand-in does not keep. A
+            ' driver is loaded by Windows, so it counts as running.
+            For Each dependency In ReadDependOnService(name).Where(Function(d) d <> "" AndAlso Not d.StartsWith("+") AndAlso Not IsDriver(d))
                 Dim failure As Win32Exception
                 Try
                     failure = StartService(dependency)
@@ -208,6 +210,15 @@ Namespace System.ServiceProcess
 
         Private Shared Function IsService(key As RegistryKey) As Boolean
             Return key IsNot Nothing AndAlso (CInt(key.GetValue("Type", 0)) And &H30) <> 0
+        End Function
+
+        ''' <summary>
+        ''' A kernel (Type 1) or file system (Type 2) driver, such as the Spooler's dependency http.
+        ''' </summary>
+        Private Shared Function IsDriver(name As String) As Boolean
+            Using key = Registry.LocalMachine.OpenSubKey(ServicesKey & "\" & name, False)
+                Return key IsNot Nothing AndAlso (CInt(key.GetValue("Type", 0)) And &H3) <> 0
+            End Using
         End Function
 
         ''' <summary>
