@@ -51,7 +51,7 @@ Partial Public Class Form1
             If [Service].Status = ServiceControllerStatus.Running Then
                 LV_Services.BeginUpdate()
                 [Service].Stop()
-                EnumServices()
+                EnumServicesInvoke()
                 LV_Services.Update()
                 ' This has no timeout, so it blocks until the service reports Stopped.
                 [Service].WaitForStatus(ServiceControllerStatus.Stopped)
@@ -61,7 +61,7 @@ Partial Public Class Form1
             End If
             LV_Services.BeginUpdate()
             [Service].Start()
-            EnumServices()
+            EnumServicesInvoke()
             LV_Services.Update()
             [Service].WaitForStatus(ServiceControllerStatus.Running)
 
@@ -80,7 +80,7 @@ Partial Public Class Form1
                 ClearPendingServiceFlag(svc.ServiceName)
             Next
 
-            EnumServices()
+            EnumServicesInvoke()
             LV_Services.Update()
             LV_Services.EndUpdate()
         Catch ex As Exception
