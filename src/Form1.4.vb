@@ -1163,35 +1163,36 @@ Partial Public Class Form1
 
                     ' The service that loads the component. A stopped transport, LPD or IPP service
                     ' reads its configuration when it next starts, and the management console runs in
-                    ' no service, so neither needs a restart.
+                    ' no service, so neither needs a restart. A disabled service is not marked, as
+                    ' Restart Selected Service refuses it.
                     Select Case Row.Key
                         Case 0, 3, 4, 5
-                            SvcSpoolerPending = True
+                            SvcSpoolerPending = Not IsServiceDisabled("Spooler")
                         Case 1
-                            SvcTPAutoConnectPending = True
+                            SvcTPAutoConnectPending = Not IsServiceDisabled("TPAutoConnSvc")
                         Case 2
-                            SvcTPVCGatewayPending = True
+                            SvcTPVCGatewayPending = Not IsServiceDisabled("TPVCGateway")
                         Case 6, 7
-                            If Software.IsTPClientServiceInstalled = True Then SvcThn32SvcPending = True
-                            If Row.Key = 7 And Software.IsTPEngineInstalled = True Then SvcSpoolerPending = True
+                            If Software.IsTPClientServiceInstalled = True Then SvcThn32SvcPending = Not IsServiceDisabled("Thn32svc")
+                            If Row.Key = 7 And Software.IsTPEngineInstalled = True Then SvcSpoolerPending = Not IsServiceDisabled("Spooler")
                         Case 8
-                            SvcTPLPDSrvPending = True
+                            SvcTPLPDSrvPending = Not IsServiceDisabled("TPLPDSrv")
                         Case 9
-                            SvcTPConnectPending = True
+                            SvcTPConnectPending = Not IsServiceDisabled("TPConnect")
                         Case 11
-                            SvcCCLUCSPending = True
+                            SvcCCLUCSPending = Not IsServiceDisabled("cclucs")
                         Case 12
-                            SvcTPPrintSvcPending = True
+                            SvcTPPrintSvcPending = Not IsServiceDisabled("TPPrintSvc")
                         Case 13
-                            SvcTPACCloudPending = True
+                            SvcTPACCloudPending = Not IsServiceDisabled("TPACCloud")
                         Case 14
-                            If Software.IsEZPConnectorPSInstalled = True Then SvcEzeepConnectorforPSPending = True
+                            If Software.IsEZPConnectorPSInstalled = True Then SvcEzeepConnectorforPSPending = Not IsServiceDisabled("ezeepConnectorforPS")
                         Case 15
-                            If TPTransportSvcStatus = ServiceControllerStatus.Running Then SvcTPTransportPending = True
+                            If TPTransportSvcStatus = ServiceControllerStatus.Running Then SvcTPTransportPending = Not IsServiceDisabled("TPTransport")
                         Case 16
-                            If TPLPDaemonSvcStatus = ServiceControllerStatus.Running Then SvcTPLPDaemonPending = True
+                            If TPLPDaemonSvcStatus = ServiceControllerStatus.Running Then SvcTPLPDaemonPending = Not IsServiceDisabled("TPLPDaemon")
                         Case 17
-                            If TPIPPGatewaySvcStatus = ServiceControllerStatus.Running Then SvcTPIPPGatewayPending = True
+                            If TPIPPGatewaySvcStatus = ServiceControllerStatus.Running Then SvcTPIPPGatewayPending = Not IsServiceDisabled("TPIPPGateway")
                     End Select
 
                 End If
@@ -1207,6 +1208,14 @@ Partial Public Class Form1
         UpdateLogFileSizes(Nothing, Nothing)
 
     End Sub
+
+    ''' <summary>
+    ''' A Start value of 4 in the service's key, read as Restart Selected Service reads it, means the
+    ''' service is disabled in Windows. A service without a key is not disabled.
+    ''' </summary>
+    Private Function IsServiceDisabled(ByVal ServiceName As String) As Boolean
+        Return CType(Microsoft.Win32.RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64).OpenSubKey("System\CurrentControlSet\services\" & ServiceName, RegistryKeyPermissionCheck.ReadSubTree, RegistryRights.ExecuteKey)?.GetValue("Start", Nothing), Integer) = 4
+    End Function
 
     Private Sub OpenLogFileLocation_Click(sender As Object, e As EventArgs) Handles OpenLogFileLocation.Click
         Process.Start("explorer.exe", """" & TPLogDir & """")
