@@ -53,6 +53,21 @@ Public Class LoggingTests
     End Sub
 
     <Fact>
+    Public Sub ApplyAndRestartAfterPortMonitorsLeavesTheSpoolerRunning()
+        Dim Form = LoggingTab()
+        Row(Form, "DalroTo Port Monitors").Checked = Not Row(Form, "DalroTo Port Monitors").Checked
+        Form.btn_LoggingApply.PerformClick()
+        Form.btn_LoggingApplySvcRestart.PerformClick()
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Form.btnRestartService.Enabled Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.Equal("Running", Form.LV_Services.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Print Spooler").SubItems(1).Text)
+        Assert.False(Form.LabelTPLoggingInfo.Visible)
+    End Sub
+
+    <Fact>
     Public Sub ComponentNotInstalledIsUnavailable()
         Dim IPPGateway = Row(LoggingTab(), "DalroTo IPP Gateway")
         Assert.Equal("Not installed", IPPGateway.SubItems(2).Text)
