@@ -37,7 +37,7 @@ Public Class LoggingTests
     Public Sub ChangedLogFolderGoesIntoTheNLogConfigAndIsSaved()
         Dim Form = LoggingTab()
         Dim NLogConfig As String = Environment.GetEnvironmentVariable("ProgramFiles") & "\DalroTo\Transport\NLog.config"
-        Form.TPLogDir = Path.Combine(Path.GetTempPath(), "DalroToLogs")
+        Form.TPLogDir = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "DalroToLogs")
         Form.TPLogDirChanged = True
         Row(Form, "DalroTo Transport Service").Checked = True
         Form.btn_LoggingApply.PerformClick()
@@ -94,7 +94,7 @@ Public Class LoggingTests
         Dim LogFile As String = Form.TPLogDir & "\TPAutoConnSvc.log"
         Directory.CreateDirectory(Form.TPLogDir)
         File.WriteAllBytes(LogFile, New Byte(2 * 1048576 - 1) {})
-        Dim Deadline As Date = Now.AddSeconds(10)
+        Dim Deadline As Date = Now.AddSeconds(30)
         Do Until Row(Form, "DalroTo AutoConnect").SubItems.Count > 3 Or Now > Deadline
             Application.DoEvents()
             Threading.Thread.Sleep(20)

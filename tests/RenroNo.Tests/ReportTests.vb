@@ -13,7 +13,7 @@ Public Class ReportTests
     <Fact>
     Public Sub ReportHoldsEveryTabAndEmbedsItsImages()
         Dim Form = ScanTests.ScannedForm1()
-        Dim ReportPath = Path.Combine(Path.GetTempPath(), "renrono-report.mht")
+        Dim ReportPath = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "renrono-report.mht")
         CreateReport.CreateTPDUReport(ReportPath)
         Dim Report = File.ReadAllText(ReportPath)
 

@@ -57,7 +57,7 @@ Public Class UserModeDumpsTests
         Row.Selected = True
         Main.OpenFileLocation.PerformClick()
         Row.Remove()
-        Threading.SpinWait.SpinUntil(Function() File.Exists(ExplorerLog), 10000)
+        Threading.SpinWait.SpinUntil(Function() File.Exists(ExplorerLog) AndAlso File.ReadAllText(ExplorerLog).EndsWith(vbLf), 10000)
         Assert.Equal("/select," & DumpFile, File.ReadAllText(ExplorerLog).Trim())
     End Sub
 End Class

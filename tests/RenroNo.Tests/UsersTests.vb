@@ -141,7 +141,7 @@ Public Class UsersTests
     <Fact>
     Public Sub UserListIsExportedWithTheChosenLogoOrAsCsv()
         Dim Form = UsersWindow()
-        Dim Report = Path.Combine(Path.GetTempPath(), "UserExport.mht")
+        Dim Report = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "UserExport.mht")
         RenroNo.CreateUserListReport.CustomLogo = New Drawing.Bitmap(40, 20)
         RenroNo.CreateUserListReport.CreateUserListReportInvoke(False, True, 1, Report)
         Dim Mht = File.ReadAllText(Report)
