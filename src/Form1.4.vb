@@ -1212,8 +1212,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' A Start value of 4 in the service's key, read as Restart Selected Service reads it, means the
-    ''' service is disabled in Windows. A service without a key is not disabled.
+    ''' A Start value of 4 in the service's key (64-bit view) means the service is disabled in
+    ''' Windows. A service without a key is not disabled.
     ''' </summary>
     Private Function IsServiceDisabled(ByVal ServiceName As String) As Boolean
         Return CType(Microsoft.Win32.RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64).OpenSubKey("System\CurrentControlSet\services\" & ServiceName, RegistryKeyPermissionCheck.ReadSubTree, RegistryRights.ExecuteKey)?.GetValue("Start", Nothing), Integer) = 4

@@ -23,7 +23,7 @@ Partial Public Class Form1
         If Logging.CheckIfRegKeyExist(RegistryHive.LocalMachine, "System\CurrentControlSet\services\" & Svc.ServiceName, RegistryKeyPermissionCheck.ReadSubTree, RegistryRights.ExecuteKey, RegistryView.Registry64) = True Then
             ' A Start value of 4 means the service is disabled in Windows. Any other value, or no
             ' value at all, lets the restart go ahead.
-            If CType(Microsoft.Win32.RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64).OpenSubKey("System\CurrentControlSet\services\" & Svc.ServiceName, RegistryKeyPermissionCheck.ReadSubTree, RegistryRights.ExecuteKey).GetValue("Start", Nothing), Integer) <> 4 Then
+            If Not IsServiceDisabled(Svc.ServiceName) Then
                 RestartSingleService = True
                 bgw_RestartServices.RunWorkerAsync()
             Else
