@@ -11,6 +11,10 @@ Public Class CollectSupportInformation
     Private Zip As FileStream
     Private Archive As ZipArchive
     Private Filename, ZipName, ReportName, ReportPath As String
+    ''' <summary>
+    ''' Set once the event log export is in the ZIP, so its check mark shows only then.
+    ''' </summary>
+    Private EventLogsCollected As Boolean
 
     Public Delegate Sub CollectTPDiagnosticsInvokeDelegate()
     Public Delegate Sub CollectTPLogsDelegate()
@@ -38,6 +42,7 @@ Public Class CollectSupportInformation
     Private Sub Btn_Collect_Click(sender As Object, e As EventArgs) Handles Btn_Collect.Click
         ' This keeps the worker from being started a second time while it is still busy.
         Btn_Collect.Enabled = False
+        EventLogsCollected = False
         ' Parts are not zero-padded, so a time of 9:05:07 gives "Time_9_5_7". The ZIP and the
         ' report share this base name.
         Filename = My.Computer.Name & "(Date_" & Date.Today.Month & "-" & Date.Today.Day & "-" & Date.Today.Year &
@@ -66,13 +71,15 @@ Public Class CollectSupportInformation
     Private Sub CollectTPDiagnostics()
 
         Try
-            Dim logSession As New EventLogSession()
-            Dim query As String = "*"
-            ' The export uses a fixed file name in the temp folder. The cleanup deletes it only
-            ' when CB_EventLogs is still checked.
-            logSession.ExportLogAndMessages("DalroTo Diagnostics", PathType.LogName, query, My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx", False, Globalization.CultureInfo.CurrentCulture)
-            Console.WriteLine("Exported DalroTo Diagnoxtics to " & My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx")
-            ZipFileExtensions.CreateEntryFromFile(Archive, My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx", "DalroToDiagnostics.evtx", CompressionLevel.Fastest)
+            Using logSession As New EventLogSession()
+                Dim query As String = "*"
+                ' The export uses a fixed file name in the temp folder. The cleanup deletes it only
+                ' when CB_EventLogs is still checked.
+                logSession.ExportLogAndMessages("DalroTo Diagnostics", PathType.LogName, query, My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx", False, Globalization.CultureInfo.CurrentCulture)
+                Console.WriteLine("Exported DalroTo Diagnoxtics to " & My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx")
+                ZipFileExtensions.CreateEntryFromFile(Archive, My.Computer.FileSystem.SpecialDirectories.Temp & "\DalroToDiagnostics.evtx", "DalroToDiagnostics.evtx", CompressionLevel.Fastest)
+                EventLogsCollected = True
+            End Using
 
         Catch ex As UnauthorizedAccessException
             Console.WriteLine("You do not have the sufficient permissions. Try running with administrator privileges. " + ex.ToString)
@@ -102,9 +109,15 @@ Public Class CollectSupportInformation
                 ZipFileExtensions.CreateEntryFromFile(Archive, file.FullName, file.Name, CompressionLevel.Fastest)
             Catch ioex As IOException
 
-                file.CopyTo(file.Directory.FullName & "\" & file.Name & ".locked")
-                ZipFileExtensions.CreateEntryFromFile(Archive, file.Directory.FullName & "\" & file.Name & ".locked", file.Name, CompressionLevel.Fastest)
-                IO.File.Delete(file.Directory.FullName & "\" & file.Name & ".locked")
+                ' A copy left by an earlier collection is overwritten; a copy that fails too is
+                ' reported like any other file, and the collection goes on.
+                Try
+                    file.CopyTo(file.Directory.FullName & "\" & file.Name & ".locked", True)
+                    ZipFileExtensions.CreateEntryFromFile(Archive, file.Directory.FullName & "\" & file.Name & ".locked", file.Name, CompressionLevel.Fastest)
+                    IO.File.Delete(file.Directory.FullName & "\" & file.Name & ".locked")
+                Catch ex As Exception
+                    MsgBox("Error: " & ex.Message, vbCritical)
+                End Try
             Catch ex As Exception
                 MsgBox("Error: " & ex.Message, vbCritical)
             End Try
@@ -117,33 +130,37 @@ Public Class CollectSupportInformation
         ' In Update mode, the archive is written out when it is disposed. Archive must therefore
         ' be disposed before Zip is closed.
         Archive = New ZipArchive(Zip, ZipArchiveMode.Update)
-        ' ProgressChanged matches the values 33, 66 and 100 to show the check marks, so they must
-        ' stay in step.
-        BackgroundWorker_Collect.ReportProgress(10, "Collecting...")
+        ' The archive and its file are closed in Finally, also when a step below fails.
+        Try
+            ' ProgressChanged matches the values 33, 66 and 100 to show the check marks, so they must
+            ' stay in step.
+            BackgroundWorker_Collect.ReportProgress(10, "Collecting...")
 
-        If (CB_TPDUReport.Checked) Then
-            ZipFileExtensions.CreateEntryFromFile(Archive, My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ReportName, ReportName, CompressionLevel.Fastest)
-        End If
-        BackgroundWorker_Collect.ReportProgress(33, "Collecting...")
+            If (CB_TPDUReport.Checked) Then
+                ZipFileExtensions.CreateEntryFromFile(Archive, My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ReportName, ReportName, CompressionLevel.Fastest)
+            End If
+            BackgroundWorker_Collect.ReportProgress(33, "Collecting...")
 
-        If (CB_TPLogs.Checked) Then
-            CollectTPLogsInvoke()
-        End If
-        BackgroundWorker_Collect.ReportProgress(66, "Collecting...")
+            If (CB_TPLogs.Checked) Then
+                CollectTPLogsInvoke()
+            End If
+            BackgroundWorker_Collect.ReportProgress(66, "Collecting...")
 
-        If (CB_EventLogs.Checked) Then
-            Try
-                CollectTPDiagnosticsInvoke()
-            Catch ex As Exception When TypeOf ex.GetBaseException() Is TypeLoadException
-                ' Without System.Diagnostics.Eventing.Reader (Mono, whose Invoke wraps the TypeLoadException) there is
-                ' no export; the ZIP goes on without it.
-                Console.WriteLine(ex.ToString)
-            End Try
-        End If
+            If (CB_EventLogs.Checked) Then
+                Try
+                    CollectTPDiagnosticsInvoke()
+                Catch ex As Exception When TypeOf ex.GetBaseException() Is TypeLoadException
+                    ' Without System.Diagnostics.Eventing.Reader (Mono, whose Invoke wraps the TypeLoadException) there is
+                    ' no export; the ZIP goes on without it.
+                    Console.WriteLine(ex.ToString)
+                End Try
+            End If
 
-        BackgroundWorker_Collect.ReportProgress(99, "Collecting...")
-        Archive.Dispose()
-        Zip.Close()
+            BackgroundWorker_Collect.ReportProgress(99, "Collecting...")
+        Finally
+            Archive.Dispose()
+            Zip.Close()
+        End Try
         BackgroundWorker_Collect.ReportProgress(100, "Completed")
 
         ' The pause keeps "Completed" visible before the save dialog opens.
@@ -158,7 +175,7 @@ Public Class CollectSupportInformation
         ElseIf ((CB_TPLogs.Checked) And (e.ProgressPercentage = 66)) Then
             PB_TPLogs.Image = Form1.ImageList.Images.Item(19)
             PB_TPLogs.Visible = True
-        ElseIf ((CB_EventLogs.Checked) And (e.ProgressPercentage = 100)) Then
+        ElseIf ((CB_EventLogs.Checked) And EventLogsCollected And (e.ProgressPercentage = 100)) Then
             PB_EventLogs.Image = Form1.ImageList.Images.Item(19)
             PB_EventLogs.Visible = True
         End If
@@ -171,7 +188,10 @@ Public Class CollectSupportInformation
 
         SaveFileDialog.FileName = Filename
 
-        If (SaveFileDialog.ShowDialog = DialogResult.OK) Then
+        ' A collection that failed offers no ZIP to save; its temporary files are deleted below.
+        If e.Error IsNot Nothing Then
+            MsgBox("Error: " & e.Error.GetBaseException().Message, vbCritical)
+        ElseIf (SaveFileDialog.ShowDialog = DialogResult.OK) Then
             newpath = SaveFileDialog.FileName
             FileCopy(My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ZipName, newpath)
         End If
@@ -199,14 +219,14 @@ Public Class CollectSupportInformation
         Btn_Collect.Enabled = True
     End Sub
     ''' <summary>
-    ''' Collect is enabled while at least one box is checked.
+    ''' Collect is enabled while at least one box is checked and no collection runs.
     ''' </summary>
     Private Sub chk_CheckedChanged(sender As Object, e As EventArgs) Handles CB_TPLogs.CheckedChanged, CB_EventLogs.CheckedChanged, CB_TPDUReport.CheckedChanged
 
         For Each child As Control In GB_SelectSupportInfo.Controls
             If TypeOf (child) Is CheckBox Then
                 If CType(child, CheckBox).Checked = True Then
-                    Btn_Collect.Enabled = True
+                    Btn_Collect.Enabled = Not BackgroundWorker_Collect.IsBusy
                     Exit For
                 Else
                     Btn_Collect.Enabled = False

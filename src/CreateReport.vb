@@ -10,12 +10,13 @@ Module CreateReport
 
     ''' <summary>
     ''' The report reads many Form1 controls, so the work is moved onto the UI thread. Invoke blocks
-    ''' the caller until the report has been written.
+    ''' the caller until the report has been written. The default instance Form1 is one per thread,
+    ''' so the shown window is taken from the open forms.
     ''' </summary>
     Sub CreateTPDUReportInvoke(ByVal Path As String)
-        If Form1.InvokeRequired Then
+        If Application.OpenForms("Form1").InvokeRequired Then
             Dim d As New CreateTPDUReportDelegate(AddressOf CreateTPDUReport)
-            Form1.Invoke(d, New Object() {Path})
+            Application.OpenForms("Form1").Invoke(d, New Object() {Path})
         Else
             CreateTPDUReport(Path)
         End If
@@ -146,7 +147,7 @@ Module CreateReport
                 vbNewLine +
                 "------=_NextPart_000_0003_01CD8FA3.F186B1B0" + vbNewLine +
                 "Content-Type: text/html;" + vbNewLine +
-                vbTab + "charset=" & Chr(34) & "iso-8859-1" & Chr(34) + vbNewLine +
+                vbTab + "charset=" & Chr(34) & "utf-8" & Chr(34) + vbNewLine +
                 "Content-Transfer-Encoding: quoted-printable" + vbNewLine +
                 vbNewLine +
                 "<!DOCTYPE HTML PUBLIC " & Chr(34) & "-//W3C//DTD HTML 4.01 Transitional//EN" & Chr(34) & " " & Chr(34) & "http://www.w3c.org/TR/1999/REC-html401-19991224/loose.dtd" & Chr(34) & ">" + vbNewLine +
@@ -246,7 +247,7 @@ Module CreateReport
                 End If
 
                 For j As Integer = 0 To Form1.LV_Hotfixes.Items.Count - 1 Step 1
-                    If Form1.LV_Hotfixes.Items(0).Text IsNot "" Then
+                    If Form1.LV_Hotfixes.Items(j).Text IsNot "" Then
                         ' "Yes" in the second column gives icon 0; anything else gives the warning
                         ' icon 2.
                         If Form1.LV_Hotfixes.Items(j).SubItems(1).Text = "Yes" Then
@@ -296,7 +297,7 @@ Module CreateReport
                 ' only while that list view has three columns.
                 For Each hotfix As MSHotFix In HFCollection
                     body = body & "<tr><td><p>"
-                    body = body & "<a href=3D" & hotfix.HFLink & ">" & hotfix.HFID & "</p></td>"
+                    body = body & "<a href=3D" & hotfix.HFLink.Replace("=", "=3D") & ">" & hotfix.HFID & "</p></td>"
                     body = body & "<td><p>" & hotfix.HFDescription & "</p></td>"
                     body = body & "<td><p>" & hotfix.HFInstalledOn & "</p></td>"
                     body = body & "</tr>"
@@ -322,14 +323,16 @@ Module CreateReport
                 If Form1.LV_Products.Items.Count > 0 Then
                     For i As Integer = 0 To Form1.LV_Products.Items.Count - 1
                         ' The icon depends on which product filter matches first. A product
-                        ' matching none of the three gets no icon, but its cells are still
-                        ' written.
+                        ' matching none of the three, such as an error row, gets no icon, but its
+                        ' row and cells are still written.
                         If filter_DalroToProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/6.png" & Chr(34) & "> "
                         ElseIf filter_dalrotiaProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/4.png" & Chr(34) & "> "
                         ElseIf filter_VMwareProduct.IsMatch(Form1.LV_Products.Items(i).Text) Then
                             body = body & "<tr><td><p><IMG src=3D" & Chr(34) & "file:///C:/res/7.png" & Chr(34) & "> "
+                        Else
+                            body = body & "<tr><td><p>"
                         End If
                         For j As Integer = 0 To Form1.LV_Products.Columns.Count - 1
                             body = body & Form1.LV_Products.Items(i).SubItems(j).Text & "</p></td><td><p>"
@@ -531,7 +534,7 @@ Module CreateReport
                             ' filter_TPGL is written in orange. This test runs before the warning
                             ' check, so such a row never gets the warning icon.
                             If TPGL = True And filter_TPGL.IsMatch(Form1.LV_Version.Items(i).SubItems(0).Text) Then
-                                body = body & "<td><p class=3Dindent><font color=" & Chr(34) & "#FF9900" & Chr(34) & ">" & Form1.LV_Version.Items(i).SubItems(j).Text & "</font></p></td>"
+                                body = body & "<td><p class=3Dindent><font color=3D" & Chr(34) & "#FF9900" & Chr(34) & ">" & Form1.LV_Version.Items(i).SubItems(j).Text & "</font></p></td>"
                             ElseIf j = 0 And Form1.LV_Version.Items(i).SubItems(0).Text.Contains("Warning:") Then
                                 body = body & "<td><p class=3Dindent><IMG src=3D" & Chr(34) & "file:///C:/res/2.png" & Chr(34) & ">" & Form1.LV_Version.Items(i).SubItems(j).Text & "</font></p></td>"
                             Else
@@ -696,8 +699,9 @@ Module CreateReport
             ' Trim drops the newline after the closing delimiter and any whitespace at the start.
             body = body.Trim
             Try
-                ' False overwrites any existing file at Path rather than appending to it.
-                My.Computer.FileSystem.WriteAllText(Path, body, False)
+                ' False overwrites any existing file at Path rather than appending to it. The text is
+                ' UTF-8, as the HTML part declares, without a byte order mark before the MIME header.
+                My.Computer.FileSystem.WriteAllText(Path, body, False, New System.Text.UTF8Encoding(False))
 
             Catch ex As Exception
                 MsgBox("Error" + vbNewLine + ex.Message, MsgBoxStyle.Exclamation, "Error")

@@ -66,7 +66,7 @@ Module CreateUserListReport
                     sw.Append(vbTab + "boundary=" + Chr(34) + "----=_NextPart_000_0003_01CD8FA3.F186B1B0" + Chr(34) & vbNewLine & vbNewLine)
                     sw.Append("------=_NextPart_000_0003_01CD8FA3.F186B1B0" & vbNewLine)
                     sw.Append("Content-Type: text/html;" & vbNewLine)
-                    sw.Append(vbTab + "charset=" + Chr(34) + "iso-8859-1" + Chr(34) & vbNewLine)
+                    sw.Append(vbTab + "charset=" + Chr(34) + "utf-8" + Chr(34) & vbNewLine)
                     sw.Append("Content-Transfer-Encoding: quoted-printable" & vbNewLine & vbNewLine)
 
                     sw.Append("<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01 Transitional//EN"" ""http://www.w3c.org/TR/1999/REC-html401-19991224/loose.dtd"">" & vbNewLine)
@@ -84,7 +84,7 @@ Module CreateUserListReport
                     sw.Append("<STYLE type=3Dtext/css>" + "tr.column" + " {BACKGROUND-COLOR: #EDEDED;}</STYLE>" + "</HEAD>" & vbNewLine)
                     sw.Append("<body>" & vbNewLine)
 
-                    sw.Append("<div class=3Dtop>" & "<table width=3D100%>" & "<tr>" & "<td align=3Dleft>" & "<IMG src=3D""file:///C:/res/Logo.png""" & "</td>" & vbNewLine &
+                    sw.Append("<div class=3Dtop>" & "<table width=3D100%>" & "<tr>" & "<td align=3Dleft>" & "<IMG src=3D""file:///C:/res/Logo.png"">" & "</td>" & vbNewLine &
                               "<td align=3Dright>" & "<font color=3D696969>" & My.Application.Info.AssemblyName & "<br>Version: " & My.Application.Info.Version.ToString & "<br><br>User list created: " & DateTime.Now & "</font></td>" & "</tr>" & "</table>" & "</div>" & vbNewLine)
                     sw.Append("<table align=3Dcenter>" & "<tr>" & "<td>" & vbNewLine & "<DIV class=3Dbg>")
                     Try
@@ -169,7 +169,7 @@ Module CreateUserListReport
                                         End Select
 
                                         If IsShowUserNames = True Then
-                                            sw.Append(TPUser.ADSI_DisplayName & "</p>" & "</td>" & "<td>" & "<p>" & TPUser.ADSI_User & "</p>" & "</td>")
+                                            sw.Append(System.Net.WebUtility.HtmlEncode(TPUser.ADSI_DisplayName) & "</p>" & "</td>" & "<td>" & "<p>" & System.Net.WebUtility.HtmlEncode(TPUser.ADSI_User) & "</p>" & "</td>")
                                         Else
                                             ' Counter runs across all groups from 0, so the first
                                             ' hidden user is "Anonymous User 0" in both name
@@ -273,8 +273,9 @@ Module CreateUserListReport
                     sw.Append("------=_NextPart_000_0003_01CD8FA3.F186B1B0--" & vbNewLine)
 
                     Try
-                        ' An existing file at Path is overwritten.
-                        My.Computer.FileSystem.WriteAllText(Path, sw.ToString, False)
+                        ' An existing file at Path is overwritten. The text is UTF-8, as the HTML part
+                        ' declares, without a byte order mark before the MIME header.
+                        My.Computer.FileSystem.WriteAllText(Path, sw.ToString, False, New UTF8Encoding(False))
                         TPUsers.Label_FetchingUsers.Text = "Creating user report, Completed!"
                         Application.DoEvents()
                         ' This blocks the UI thread for one second after the completion text is

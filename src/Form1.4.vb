@@ -34,8 +34,10 @@ Partial Public Class Form1
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             ' Clearing removes the item text as well. The first Add below therefore fills the
             ' first column and the second Add the status column, and repeated refreshes do not
-            ' pile up columns.
+            ' pile up columns. The check box is cleared too, so only the Enabled branch checks the
+            ' row and a refresh shows a disabled or removed component unchecked.
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPVCGSvcInstalled = True Then
 
@@ -118,6 +120,7 @@ Partial Public Class Form1
         Try
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             ' Lowercasing makes the match below case-insensitive, so "TPPRN" in the registry
             ' matches as well.
@@ -194,6 +197,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             TPMGDriver = TPMGDriver.ToLower
             If TPMGDriver.Contains("tpmprn") Then
@@ -231,6 +235,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             ' Either check alone makes the component available. Both are always evaluated because
             ' Or does not short-circuit.
@@ -269,6 +274,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPClientInstalled = True Or Software.IsVMViewClientInstalled = True Then
                 LVI.Group = LVLogGroup_Available
@@ -311,6 +317,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             ' Any one of the four products makes this row available. It counts as enabled when any
             ' of the five sources at positions 15 to 19 is above zero.
@@ -361,6 +368,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsHISSvcInstalled = True Then
 
@@ -396,6 +404,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPConnectInstalled = True Then
 
@@ -433,6 +442,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPLicSrvInstalled = True Then
 
@@ -494,6 +504,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsCCLUCSInstalled = True Then
 
@@ -530,6 +541,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPPrintSvcInstalled = True Then
 
@@ -584,6 +596,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If IsThinmonInstalled = True Or IsTPWPMonInstalled = True Or IsTPVMMonInstalled = True Or IsTPFMSMonInstalled = True Then
 
@@ -622,6 +635,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPACSvcInstalled = True Then
 
@@ -658,6 +672,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPACCloudSvcInstalled = True Then
 
@@ -693,6 +708,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             ' The connector on a workstation and the one for print servers log through the same
             ' source at position 30.
@@ -734,6 +750,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPTransportInstalled = True Then
 
@@ -773,6 +790,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPLPDaemonInstalled = True Then
 
@@ -812,6 +830,7 @@ Partial Public Class Form1
 
             Dim LVI As ListViewItem = GetLoggingItem(ItemNumb)
             LVI.SubItems.Clear()
+            LVI.Checked = False
 
             If Software.IsTPIPPGatewayInstalled = True Then
 
@@ -1005,12 +1024,12 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' The restart notice, its picture and Apply and Restart Service(s) show while any service
-    ''' still waits for its restart.
+    ''' still waits for its restart. The button stays disabled while a restart runs.
     ''' </summary>
     Private Sub PendingServiceRestart()
         PBTPLoggingInfo.Visible = IsPendingSvcRestart
         LabelTPLoggingInfo.Visible = IsPendingSvcRestart
-        btn_LoggingApplySvcRestart.Enabled = IsPendingSvcRestart
+        btn_LoggingApplySvcRestart.Enabled = IsPendingSvcRestart And Not bgw_RestartServices.IsBusy
     End Sub
 
     ''' <summary>

@@ -25,6 +25,7 @@ Partial Public Class Form1
             ' value at all, lets the restart go ahead.
             If Not IsServiceDisabled(Svc.ServiceName) Then
                 RestartSingleService = True
+                btn_LoggingApplySvcRestart.Enabled = False
                 bgw_RestartServices.RunWorkerAsync()
             Else
                 MessageBox.Show("Service is disabled and cannot be restarted.", "Service Disabled", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -47,23 +48,26 @@ Partial Public Class Form1
                 If svc.Status = ServiceControllerStatus.Running Then DependentRunningServices.Add(svc)
             Next
 
-            ' A service that is not running is only started, not stopped first.
+            ' A service that is not running is only started, not stopped first. This runs on the
+            ' worker thread, so the list view is reached through Invoke.
             If [Service].Status = ServiceControllerStatus.Running Then
-                LV_Services.BeginUpdate()
+                Invoke(New MethodInvoker(AddressOf LV_Services.BeginUpdate))
                 [Service].Stop()
                 EnumServicesInvoke()
-                LV_Services.Update()
+                Invoke(New MethodInvoker(AddressOf LV_Services.Update))
                 ' This has no timeout, so it blocks until the service reports Stopped.
                 [Service].WaitForStatus(ServiceControllerStatus.Stopped)
-                LV_Services.Update()
-                LV_Services.EndUpdate()
+                Invoke(New MethodInvoker(AddressOf LV_Services.Update))
+                Invoke(New MethodInvoker(AddressOf LV_Services.EndUpdate))
 
             End If
-            LV_Services.BeginUpdate()
+            Invoke(New MethodInvoker(AddressOf LV_Services.BeginUpdate))
             [Service].Start()
             EnumServicesInvoke()
-            LV_Services.Update()
-            [Service].WaitForStatus(ServiceControllerStatus.Running)
+            Invoke(New MethodInvoker(AddressOf LV_Services.Update))
+            ' A service that fails while starting never reports Running, so the wait ends with a
+            ' TimeoutException after two minutes.
+            [Service].WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(2))
 
             'start  left over services that were running before the restart
             For Each svc In DependentRunningServices
@@ -73,7 +77,7 @@ Partial Public Class Form1
                     svc.Start()
                     'some services are slow restarting and will not restart if not allowed to finsh starting
                     If svc.ServiceName = "TPAutoConnSvc" Or svc.ServiceName = "TPPrintSvc" Then
-                        svc.WaitForStatus(ServiceControllerStatus.Running)
+                        svc.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(2))
                     End If
                 End If
                 ' The flag is cleared for every dependent, whether or not it had to be started.
@@ -81,25 +85,29 @@ Partial Public Class Form1
             Next
 
             EnumServicesInvoke()
-            LV_Services.Update()
-            LV_Services.EndUpdate()
+            Invoke(New MethodInvoker(AddressOf LV_Services.Update))
+            Invoke(New MethodInvoker(AddressOf LV_Services.EndUpdate))
         Catch ex As Exception
+            ' A failure after BeginUpdate would leave the list view without redrawing, so it is
+            ' released here.
+            Invoke(New MethodInvoker(AddressOf LV_Services.EndUpdate))
             MsgBox("Error: [RestartServices] " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
 
     ''' <summary>
-    ''' Only these two service names have a flag to clear here. Any other name is ignored.
+    ''' Only these two service names have a flag to clear here. Any other name is ignored. Called
+    ''' on the worker thread, so the rows are refreshed through Invoke.
     ''' </summary>
     Private Sub ClearPendingServiceFlag(ByVal ServiceName As String)
         If ServiceName = "TPAutoConnSvc" Then
             SvcTPAutoConnectPending = False
-            EnumTPAutoConnect()
+            Invoke(New MethodInvoker(AddressOf EnumTPAutoConnect))
         End If
         If ServiceName = "TPPrintSvc" Then
             SvcTPPrintSvcPending = False
-            EnumTPHA()
+            Invoke(New MethodInvoker(AddressOf EnumTPHA))
         End If
     End Sub
     ''' <summary>
@@ -108,6 +116,8 @@ Partial Public Class Form1
     Private Sub btn_LoggingApplySvcRestart_Click(sender As Object, e As EventArgs) Handles btn_LoggingApplySvcRestart.Click
         btn_LoggingApply.PerformClick()
         btnRestartService.Enabled = False
+        ' The worker runs until RunWorkerCompleted, whose PendingServiceRestart enables this again.
+        btn_LoggingApplySvcRestart.Enabled = False
         RestartSingleService = False
         bgw_RestartServices.RunWorkerAsync()
         TS_ProgressBar.Visible = True
@@ -133,10 +143,10 @@ Partial Public Class Form1
             If SvcSpoolerPending = True Then
                 Svc.ServiceName = "Spooler"
                 RestartServices(Svc, I)
-                EnumThinmon()
-                EnumTPOG()
-                EnumTPMG()
-                EnumVLayer()
+                Invoke(New MethodInvoker(AddressOf EnumThinmon))
+                Invoke(New MethodInvoker(AddressOf EnumTPOG))
+                Invoke(New MethodInvoker(AddressOf EnumTPMG))
+                Invoke(New MethodInvoker(AddressOf EnumVLayer))
                 ' The flag is cleared after the restart, so the next pass moves on to the next
                 ' pending service.
                 SvcSpoolerPending = False
@@ -144,74 +154,74 @@ Partial Public Class Form1
             ElseIf SvcEzeepConnectorforPSPending = True Then
                 Svc.ServiceName = "ezeepConnectorforPS"
                 RestartServices(Svc, I)
-                EnumEzeepConnector()
+                Invoke(New MethodInvoker(AddressOf EnumEzeepConnector))
                 SvcEzeepConnectorforPSPending = False
 
             ElseIf SvcCCLUCSPending = True Then
                 Svc.ServiceName = "cclucs"
                 RestartServices(Svc, I)
-                EnumCCLUCS()
+                Invoke(New MethodInvoker(AddressOf EnumCCLUCS))
                 SvcCCLUCSPending = False
 
             ElseIf SvcTPAutoConnectPending = True Then
                 Svc.ServiceName = "TPAutoConnSvc"
                 RestartServices(Svc, I)
-                EnumTPAutoConnect()
+                Invoke(New MethodInvoker(AddressOf EnumTPAutoConnect))
                 SvcTPAutoConnectPending = False
 
             ElseIf SvcTPACCloudPending = True Then
                 Svc.ServiceName = "TPACCloud"
                 RestartServices(Svc, I)
-                EnumTPACCloudService()
+                Invoke(New MethodInvoker(AddressOf EnumTPACCloudService))
                 SvcTPACCloudPending = False
 
             ElseIf SvcTPVCGatewayPending = True Then
                 Svc.ServiceName = "TPVCGateway"
                 RestartServices(Svc, I)
-                EnumTPVCGateway()
+                Invoke(New MethodInvoker(AddressOf EnumTPVCGateway))
                 SvcTPVCGatewayPending = False
 
             ElseIf SvcThn32SvcPending = True Then
                 Svc.ServiceName = "Thn32svc"
                 RestartServices(Svc, I)
-                EnumDalroToClient()
-                EnumConnectionProtocols()
+                Invoke(New MethodInvoker(AddressOf EnumDalroToClient))
+                Invoke(New MethodInvoker(AddressOf EnumConnectionProtocols))
                 SvcThn32SvcPending = False
 
             ElseIf SvcTPLPDSrvPending = True Then
                 Svc.ServiceName = "TPLPDSrv"
                 RestartServices(Svc, I)
-                EnumHIS()
+                Invoke(New MethodInvoker(AddressOf EnumHIS))
                 SvcTPLPDSrvPending = False
 
             ElseIf SvcTPConnectPending = True Then
                 Svc.ServiceName = "TPConnect"
                 RestartServices(Svc, I)
-                EnumTPConnectionService()
+                Invoke(New MethodInvoker(AddressOf EnumTPConnectionService))
                 SvcTPConnectPending = False
 
             ElseIf SvcTPPrintSvcPending = True Then
                 Svc.ServiceName = "TPPrintSvc"
                 RestartServices(Svc, I)
-                EnumTPHA()
+                Invoke(New MethodInvoker(AddressOf EnumTPHA))
                 SvcTPPrintSvcPending = False
 
             ElseIf SvcTPTransportPending = True Then
                 Svc.ServiceName = "TPTransport"
                 RestartServices(Svc, I)
-                EnumTPTransportService()
+                Invoke(New MethodInvoker(AddressOf EnumTPTransportService))
                 SvcTPTransportPending = False
 
             ElseIf SvcTPLPDaemonPending = True Then
                 Svc.ServiceName = "TPLPDaemon"
                 RestartServices(Svc, I)
-                EnumTPLPDaemon()
+                Invoke(New MethodInvoker(AddressOf EnumTPLPDaemon))
                 SvcTPLPDaemonPending = False
 
             ElseIf SvcTPIPPGatewayPending = True Then
                 Svc.ServiceName = "TPIPPGateway"
                 RestartServices(Svc, I)
-                EnumTPIPPGateway()
+                Invoke(New MethodInvoker(AddressOf EnumTPIPPGateway))
                 SvcTPIPPGatewayPending = False
 
             End If
@@ -221,7 +231,7 @@ Partial Public Class Form1
 
         ' This keeps the final status visible for a moment before the bar is hidden.
         Thread.Sleep(1000)
-        TS_ProgressBar.Visible = False
+        Invoke(New MethodInvoker(Sub() TS_ProgressBar.Visible = False))
     End Sub
 
     Private Sub bgw_RestartServices_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles bgw_RestartServices.ProgressChanged

@@ -794,8 +794,8 @@ Module Logging
                 preStartIndex -= 1
             End While
             If preStartIndex < 0 OrElse JsonContent(preStartIndex) <> ","c Then
-                ' Fallback
-                preStartIndex = serilogStartIndex - 1
+                ' Fallback: the cut starts at the key itself, so a brace before it stays.
+                preStartIndex = serilogStartIndex
             End If
 
             Dim postEndIndex As Integer = closeBraceIndex
@@ -806,6 +806,8 @@ Module Logging
                    JsonContent(postEndIndex + 1) = vbTab)
                 postEndIndex += 1
             End While
+            ' A first key has no comma before it, so the comma after it goes with the section.
+            If preStartIndex = serilogStartIndex AndAlso postEndIndex + 1 < JsonContent.Length AndAlso JsonContent(postEndIndex + 1) = ","c Then postEndIndex += 1
 
             ' The cut keeps everything before the separator and everything after the trailing
             ' whitespace that follows the closing brace.

@@ -63,18 +63,14 @@ Public Class SelectProcesses
         Try
 
             If Form1.LV_Processes.Items.Count > 0 Then
-                ' This is a prefix search, so an existing entry that merely begins with the typed
-                ' name also blocks the add.
-                If Form1.LV_Processes.FindItemWithText(TB_ProcessName.Text.Trim(), False, 0, True) IsNot Nothing Then
+                ' Only an entry with the whole name, in any case, blocks the add.
+                If Form1.LV_Processes.FindItemWithText(TB_ProcessName.Text.Trim(), False, 0, False) IsNot Nothing Then
                     MsgBox(TB_ProcessName.Text.Trim() & " has already been added.", 64 + 0)
                     Exit Sub
                 End If
             End If
 
             Dim lvi As New ListViewItem(TB_ProcessName.Text.Trim(), 15)
-            ' The entry is added before the registry writes, so if a write fails it stays in the
-            ' list and the form stays open.
-            Form1.LV_Processes.Items.Add(lvi)
 
             'Configure Crash Dump
             Dim Registry64Bit As RegistryKey
@@ -90,6 +86,9 @@ Public Class SelectProcesses
             LocalDumpsBit.SetValue("DumpType", "2", RegistryValueKind.DWord)
 
             LocalDumpsBit.Close()
+            ' The entry is added once its dump settings are written, so a failed write leaves no
+            ' row for it and the form stays open.
+            Form1.LV_Processes.Items.Add(lvi)
 
             If CB_IncludePageHeap.Checked = True Then
                 lvi.SubItems.Add("Yes")

@@ -188,7 +188,7 @@ Public Class TPUsers
         ' thread here, so the worker thread waits until it returns.
         If Form1.InvokeRequired Then
             ' // We're not in the UI thread, so we need to call Invoke
-            Form1.Invoke(New GetTPUsersDelegate(AddressOf GetTPUsers))
+            Form1.Invoke(New GetTPUsersDelegate(AddressOf GetTPUsers), ObjectPath)
             Return
         End If
 
@@ -271,7 +271,9 @@ Public Class TPUsers
                 Try
                     ResultCollection = ADSearcher.FindAll()
                 Catch ex As Exception
+                    ' Without results there are no users to read.
                     MsgBox(ex.Message, vbCritical)
+                    Exit Sub
                 End Try
 
                 For CollectionCount = 0 To ResultCollection.Count - 1 ' start counter at 0
@@ -533,13 +535,13 @@ Public Class TPUsers
                         itm.SubItems.Add(LVUsersid)
 
                         If TempTPUser.ADSI_IsTPEnabled Then
-                            itm.SubItems.Add("Enabled", Color.DarkOrange, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add("Enabled", Color.DarkOrange, Color.White, DefaultFont)
                         Else
                             itm.SubItems.Add("Disabled")
                         End If
 
                         If TempTPUser.ADSI_IsTPMPEnabled Then
-                            itm.SubItems.Add("Enabled", Color.DarkOrange, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add("Enabled", Color.DarkOrange, Color.White, DefaultFont)
                         Else
                             itm.SubItems.Add("Disabled")
                         End If
@@ -557,15 +559,15 @@ Public Class TPUsers
                         End If
 
                         If TempTPUser.ADSI_UserStatus = 0 Then
-                            itm.SubItems.Add(strFreeLicenseMissingStatus, Color.DarkRed, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add(strFreeLicenseMissingStatus, Color.DarkRed, Color.White, DefaultFont)
                         ElseIf TempTPUser.ADSI_UserStatus = 1 Then
-                            itm.SubItems.Add(strLicUsedBoundStatus, Color.DarkOrange, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add(strLicUsedBoundStatus, Color.DarkOrange, Color.White, DefaultFont)
                         ElseIf TempTPUser.ADSI_UserStatus = 2 Then
-                            itm.SubItems.Add(strLicUsedReleaseStatus, Color.DarkSeaGreen, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add(strLicUsedReleaseStatus, Color.DarkSeaGreen, Color.White, DefaultFont)
                         ElseIf TempTPUser.ADSI_UserStatus = 3 Then
-                            itm.SubItems.Add(strBlockedStatus, Color.DarkRed, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add(strBlockedStatus, Color.DarkRed, Color.White, DefaultFont)
                         ElseIf TempTPUser.ADSI_UserStatus = 4 Then
-                            itm.SubItems.Add(strNoLicAssignedStatus, Color.Black, Color.White, New Font(DefaultFont, FontStyle.Regular))
+                            itm.SubItems.Add(strNoLicAssignedStatus, Color.Black, Color.White, DefaultFont)
                         End If
 
                         ' The tag holds ADSI_ObjectID, the entry's index in the search result at
@@ -610,14 +612,14 @@ Public Class TPUsers
             Label_Page.Text = "Page " & PageCurrent & " of " & PageCount
 
             Call UpdateLicenseUsage(CountInc, ItemCountInc, counter) ' update number of overall items
-            TS_StatusLabelOverallItems.Text = StatusLabelOverallItems
 
             If IsFiltered Then
-                StatusLabelOverallItems = " (filtered)"
+                StatusLabelOverallItems &= " (filtered)"
                 Label_Filtered.Visible = True
             Else
                 Label_Filtered.Visible = False
             End If
+            TS_StatusLabelOverallItems.Text = StatusLabelOverallItems
 
             If PageCurrent = 1 Then 'first page
                 btn_PageBack.Enabled = False
@@ -671,9 +673,9 @@ Public Class TPUsers
                 TSMLicRemoveUser.Enabled = False
             End If
 
-            ' Removing is offered only once the license is no longer blocked, which matches the
-            ' checks in LicRemoveUser.
-            If TempUser.ADSI_ISLicBlocked Then TSMLicRemoveUser.Enabled = False Else TSMLicRemoveUser.Enabled = True
+            ' Removing is offered only for an enabled user whose license is no longer blocked,
+            ' which matches the checks in LicRemoveUser.
+            If TempUser.ADSI_ISLicBlocked Or Not TempUser.ADSI_IsTPEnabled Then TSMLicRemoveUser.Enabled = False Else TSMLicRemoveUser.Enabled = True
 
             If TempUser.ADSI_IsUserRemoved Then
                 TSMLicRecoverUser.Enabled = True
@@ -956,7 +958,12 @@ Public Class TPUsers
                 ' RecoverUsers never removes entries from TPUserList, so this loop can walk the
                 ' list directly.
                 For Each TempTPUser As TPUser In TPUserList
-                    Call RecoverUsers(TempTPUser.ADSI_ObjectID, TempTPUser)
+                    ' A user that fails is reported, and the others are still recovered.
+                    Try
+                        Call RecoverUsers(TempTPUser.ADSI_ObjectID, TempTPUser)
+                    Catch ex As Exception
+                        MsgBox(ex.Message, vbCritical)
+                    End Try
                     count += 1
                     TS_ProgressBar.Value = (CDbl(count) / TPUserList.Count) * 100 ' report progress
                     System.Windows.Forms.Application.DoEvents()
@@ -1000,7 +1007,7 @@ Public Class TPUsers
     Private Sub RecoverUsers(ID As String, TPUser As TPUser, Optional selectedItem As ListViewItem = Nothing)
 
         ' Only users marked for deletion are changed, so the bulk recovery can pass every user.
-        ' There is no Try here: an exception ends the caller's loop.
+        ' There is no Try here: each caller reports an exception.
         If TPUser.ADSI_IsUserRemoved Then
 
             Dim ADSearcher As New DirectorySearcher

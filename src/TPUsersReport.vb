@@ -61,7 +61,10 @@ Public Class TPUsersReport
     Private Sub btn_TPUsersReportChoose_Click(sender As Object, e As EventArgs) Handles btn_TPUsersReportChoose.Click
         If OpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             Try
-                CreateUserListReport.CustomLogo = Image.FromFile(OpenFileDialog.FileName)
+                Dim ChosenLogo As Image = Image.FromFile(OpenFileDialog.FileName)
+                ' A logo chosen before is released with its file; the about box keeps its own.
+                If CreateUserListReport.CustomLogo IsNot TPDU_AboutBox.PB_Logo.Image Then CreateUserListReport.CustomLogo.Dispose()
+                CreateUserListReport.CustomLogo = ChosenLogo
                 PB_TPUserReport.Image = CreateUserListReport.CustomLogo
             Catch ex As Exception
                 MsgBox(ex.Message, vbExclamation, Me.AcceptButton)

@@ -24,10 +24,11 @@ Module VersionInfo
     Private TPDir As Array
 
     ''' <summary>
-    ''' Win32 call that turns off WOW64 file system redirection for the calling thread.
+    ''' Win32 call that turns off WOW64 file system redirection for the calling thread. OldValue
+    ''' receives the value that would turn it on again.
     ''' </summary>
     <DllImport("KERNEL32.DLL", EntryPoint:="Wow64DisableWow64FsRedirection")>
-    Public Function DisableWow64Redirection() As Boolean
+    Public Function DisableWow64Redirection(ByRef OldValue As IntPtr) As Boolean
     End Function
 
     Public TPGL As Boolean = False
@@ -234,8 +235,8 @@ Module VersionInfo
                 GetTPFilesSystem32(LVGroup3)
             End If
 
-            'DalroTo Client for VMware Horizon
-            If Software.IsTPClientInstalled = True Then
+            'DalroTo Client for VMware Horizon, a DalroTo Client with a folder of its own
+            If Software.IsTPClientInstalled = True And (My.Computer.FileSystem.DirectoryExists(ProgramFiles & "\DalroTo Client for VMware Horizon\") Or My.Computer.FileSystem.DirectoryExists(ProgramFilesx86 & "\DalroTo Client for VMware Horizon\")) Then
                 I = 0
                 Dim TPDirPath4() As String = {ProgramFiles & "\DalroTo Client for VMware Horizon\", ProgramFilesx86 & "\DalroTo Client for VMware Horizon\"}
                 Dim LVGroup4 As ListViewGroup = New ListViewGroup("DalroTo Client for VMware Horizon")
@@ -264,7 +265,7 @@ Module VersionInfo
                 If System.IO.File.Exists(TPGLPath & "TPGenLic.dll") Then
                     Dim FileVer1 As System.Diagnostics.FileVersionInfo = system.Diagnostics.FileVersionInfo.GetVersionInfo(TPGLPath & "TPGenLic.dll")
                     TPGL1 = " - General License"
-                    If filter_CopyRight.IsMatch(FileVer1.LegalCopyright) Then TPGL = True
+                    If FileVer1.LegalCopyright IsNot Nothing AndAlso filter_CopyRight.IsMatch(FileVer1.LegalCopyright) Then TPGL = True
                 End If
                 Dim LVGroup5 As ListViewGroup = New ListViewGroup("DalroTo Engine" & TPGL1)
                 Form1.LV_Version.Groups.Add(LVGroup5)
@@ -650,6 +651,7 @@ Module VersionInfo
     Private Sub GetTPFilesSystem32(ByVal LVGroup As ListViewGroup)
 
         Dim UTCint As Integer = 1
+        Dim OldWow64Value As IntPtr
         Dim FileVer As System.Diagnostics.FileVersionInfo
         Dim FileInfo As System.IO.FileInfo
 
@@ -659,7 +661,7 @@ Module VersionInfo
             If CStr(Environment.OSVersion.Version.Major) & "." & CStr(Environment.OSVersion.Version.Minor) = "5.2" Then
                 ' On version 5.2 the Sysnative alias is not used. Instead WOW64 file system
                 ' redirection is turned off for this thread, and System32 is listed directly.
-                DisableWow64Redirection()
+                DisableWow64Redirection(OldWow64Value)
                 System32Dir = getFiles(SYSTEMROOT & "\System32", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
             Else
                 System32Dir = getFiles(SYSTEMROOT & "\Sysnative", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)

@@ -27,6 +27,14 @@ Public Class LoggingTests
         Assert.Equal("Enabled", Row(Form, "DalroTo AutoConnect").SubItems(2).Text)
         Assert.True(Form.LabelTPLoggingInfo.Visible And Form.btn_LoggingApplySvcRestart.Enabled)
 
+        ' Turned off outside the program: the rows read again show it disabled and unchecked.
+        Dim Debug = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\DalroTo\Debug", True)
+        Debug.SetValue("TPAutoConnect", 0)
+        Debug.SetValue("TPAutoConnSvc", 0)
+        Form.btn_LoggingApply.PerformClick()
+        Assert.Equal("Disabled", Row(Form, "DalroTo AutoConnect").SubItems(2).Text)
+        Assert.False(Row(Form, "DalroTo AutoConnect").Checked)
+
         Row(Form, "DalroTo AutoConnect").Checked = False
         Form.btn_LoggingApply.PerformClick()
         Assert.Equal(0, DebugValue("TPAutoConnSvc"))
@@ -57,14 +65,39 @@ Public Class LoggingTests
         Dim Form = LoggingTab()
         Row(Form, "DalroTo Port Monitors").Checked = Not Row(Form, "DalroTo Port Monitors").Checked
         Form.btn_LoggingApply.PerformClick()
-        Form.btn_LoggingApplySvcRestart.PerformClick()
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Form.btnRestartService.Enabled Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        ' The restart worker reaches the window's controls only through Invoke.
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Form.btn_LoggingApplySvcRestart.PerformClick()
+            ' While it runs, Apply leaves the button disabled and a second click starts nothing.
+            Form.btn_LoggingApply.PerformClick()
+            Assert.False(Form.btn_LoggingApplySvcRestart.Enabled)
+            Form.btn_LoggingApplySvcRestart.PerformClick()
+            Dim Deadline As Date = Now.AddMinutes(1)
+            Do Until Form.btnRestartService.Enabled Or Now > Deadline
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
         Assert.Equal("Running", Form.LV_Services.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Print Spooler").SubItems(1).Text)
+        Assert.Equal("Logging configured", Form.TS_LabelStatus.Text)
         Assert.False(Form.LabelTPLoggingInfo.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SerilogSectionThatIsTheFirstKeyIsRemovedLeavingValidJson()
+        Dim Json = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "appsettings.json")
+        File.WriteAllText(Json, "{}")
+        RenroNo.Logging.EnableLoggingInSerilogJsonConfig(Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\Logs", Json, "TPIPPGateway")
+        Assert.StartsWith("{""Serilog"": {", File.ReadAllText(Json))
+        RenroNo.Logging.DisableLoggingInSerilogJsonConfig(Json)
+        Assert.Equal("{}", File.ReadAllText(Json))
+
+        File.WriteAllText(Json, "{" & vbCrLf & "  ""Serilog"": { ""MinimumLevel"": ""Debug"" }," & vbCrLf & "  ""AllowedHosts"": ""*""" & vbCrLf & "}")
+        RenroNo.Logging.DisableLoggingInSerilogJsonConfig(Json)
+        Assert.Equal("{" & vbCrLf & "  " & vbCrLf & "  ""AllowedHosts"": ""*""" & vbCrLf & "}", File.ReadAllText(Json))
     End Sub
 
     <Fact>

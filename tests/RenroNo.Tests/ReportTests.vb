@@ -16,6 +16,9 @@ Public Class ReportTests
         Dim ReportPath = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "renrono-report.mht")
         CreateReport.CreateTPDUReport(ReportPath)
         Dim Report = File.ReadAllText(ReportPath)
+        ' UTF-8 as the HTML part declares, and the MIME header first.
+        Assert.Equal(AscW("M"c), File.ReadAllBytes(ReportPath)(0))
+        Assert.Contains("charset=""utf-8""", Report)
 
         Assert.Contains(Form.ComputerName.Text, Report)
         For Each List As ListView In {Form.LV_Hotfixes, Form.LV_Products, Form.LV_Services, Form.LV_Version, Form.LV_Processes, Form.LV_Dumps, Form.LV_Licenses}
@@ -65,16 +68,29 @@ Public Class ReportTests
         Dim Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Dim Dialog As CollectSupportInformation = RenroNo.My.MyProject.Forms.CollectSupportInformation
         Dialog.SaveFileDialog.InitialDirectory = Folder
-        ' Presses Collect once, then Save in the dialog that asks where the ZIP goes.
+        ' Presses Collect once, then Save in the dialog that asks where the ZIP goes, noting the
+        ' check marks shown then.
         Dim Collected = False
+        Dim Marks As Boolean() = Nothing
         Dim Clicker As New Timer With {.Interval = 200, .Enabled = True}
         AddHandler Clicker.Tick, Sub()
                                      If Dialog.Visible And Not Collected Then Collected = True : Dialog.Btn_Collect.PerformClick()
                                      Dim SaveAs = Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(F) F.GetType().Name = "DialogForm")
-                                     If SaveAs IsNot Nothing Then SaveAs.AcceptButton.PerformClick()
+                                     If SaveAs IsNot Nothing Then Marks = {Dialog.PB_TPDUReport.Visible, Dialog.PB_TPLogs.Visible, Dialog.PB_EventLogs.Visible} : SaveAs.AcceptButton.PerformClick()
                                  End Sub
+        ' A box toggled while the worker runs leaves Collect disabled.
+        Dim CollectEnabled As Boolean = True
+        AddHandler Dialog.BackgroundWorker_Collect.ProgressChanged, Sub(Sender, e)
+                                                                        If e.ProgressPercentage < 100 Then Return
+                                                                        Dialog.CB_TPLogs.Checked = False
+                                                                        Dialog.CB_TPLogs.Checked = True
+                                                                        CollectEnabled = Dialog.Btn_Collect.Enabled
+                                                                    End Sub
         Form.CollectSupportInformationToolStripMenuItem.PerformClick()
         Clicker.Dispose()
+        Assert.False(CollectEnabled)
+        ' This machine has no event log export (Mono), so only the report and the logs are marked.
+        Assert.Equal({True, True, False}, Marks)
 
         Using Zip As New IO.Compression.ZipArchive(File.OpenRead(Directory.GetFiles(Folder).Single()))
             Dim Names = Zip.Entries.Select(Function(Entry) Entry.Name).OrderBy(Function(Name) Name).ToList()
@@ -82,5 +98,54 @@ Public Class ReportTests
             Assert.Contains(Form.ComputerName.Text, New StreamReader(Zip.GetEntry(Report).Open()).ReadToEnd())
             Assert.Equal(Directory.GetFiles(Form.TPLogDir).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(Name) Name), Names.Where(Function(Name) Name <> Report))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Runs Collect Support Information: presses Collect, closes each message box and cancels a
+    ''' save dialog. Returns the titles of the message boxes and whether a save dialog was offered.
+    ''' </summary>
+    Private Shared Function CollectWithMessages(Form As RenroNo.Form1, ByRef SaveOffered As Boolean) As List(Of String)
+        Dim Dialog As CollectSupportInformation = RenroNo.My.MyProject.Forms.CollectSupportInformation
+        Dim Messages As New List(Of String)
+        Dim Offered = False
+        Dim Collected = False
+        Dim Clicker As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler Clicker.Tick, Sub()
+                                     If Dialog.Visible And Not Collected Then Collected = True : Dialog.Btn_Collect.PerformClick()
+                                     For Each Shown In Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
+                                         If Shown.GetType().Name = "MessageBoxForm" Then Messages.Add(Shown.Text) : Shown.Close()
+                                         If Shown.GetType().Name = "DialogForm" Then Offered = True : Shown.CancelButton.PerformClick()
+                                     Next
+                                 End Sub
+        Form.CollectSupportInformationToolStripMenuItem.PerformClick()
+        Clicker.Dispose()
+        SaveOffered = Offered
+        Return Messages
+    End Function
+
+    <Fact>
+    Public Sub FailedCollectionIsReportedAndOffersNoZip()
+        Dim Form = ScanTests.ScannedForm1()
+        Form.TPLogDir = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "NoSuchLogFolder")
+        Dim SaveOffered As Boolean
+        Dim Messages = CollectWithMessages(Form, SaveOffered)
+        Form.TPLogDir = Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\Logs"
+        Assert.False(SaveOffered)
+        Assert.Single(Messages)
+        Assert.Empty(Directory.GetFiles(My.Computer.FileSystem.SpecialDirectories.Temp, "*(Date_*.zip"))
+    End Sub
+
+    <Fact>
+    Public Sub LogFileThatCannotEvenBeCopiedIsReportedAndTheCollectionGoesOn()
+        Dim Form = ScanTests.ScannedForm1()
+        Form.TPLogDir = Environment.GetEnvironmentVariable("ALLUSERSPROFILE") & "\DalroTo\Logs"
+        Dim SaveOffered As Boolean
+        Dim Messages As List(Of String)
+        ' Held open by a program that shares it with no one.
+        Using Logger As New FileStream(Path.Combine(Form.TPLogDir, "TPRDP.log"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Messages = CollectWithMessages(Form, SaveOffered)
+        End Using
+        Assert.Single(Messages)
+        Assert.True(SaveOffered)
     End Sub
 End Class

@@ -143,4 +143,37 @@ Public Class ScanTests
             RenroNo.Software.GetSoftware()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub InvokeFromAWorkerReachesTheShownWindow()
+        Dim Form = ScannedForm1()
+        Dim ReportPath = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "worker-report.mht")
+        Form.LV_Products.Items.Clear()
+        Dim Worker = Threading.Tasks.Task.Run(Sub()
+                                                  RenroNo.Software.GetSoftwareInvoke()
+                                                  RenroNo.CreateReport.CreateTPDUReportInvoke(ReportPath)
+                                              End Sub)
+        Dim Deadline As Date = Now.AddMinutes(1)
+        Do Until Worker.IsCompleted Or Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(Worker.IsCompleted)
+        Assert.Contains(Texts(Form.LV_Products), Function(r) r.StartsWith("DalroTo Engine|64bit|"))
+        Assert.Contains(Form.ComputerName.Text, File.ReadAllText(ReportPath))
+    End Sub
+
+    <Fact>
+    Public Sub HorizonClientGroupNeedsItsOwnFolder()
+        ScannedForm1()
+        RenroNo.Software.IsTPClientInstalled = True
+        Try
+            RenroNo.VersionInfo.VersionInfo()
+            Assert.Contains("DalroTo Client", RenroNo.VersionInfo.LV_VersionGroupList.Select(Function(g) g.Header))
+            Assert.DoesNotContain("DalroTo Client for VMware Horizon", RenroNo.VersionInfo.LV_VersionGroupList.Select(Function(g) g.Header))
+        Finally
+            RenroNo.Software.IsTPClientInstalled = False
+            RenroNo.VersionInfo.VersionInfo()
+        End Try
+    End Sub
 End Class

@@ -100,7 +100,7 @@ Public Class UsersTests
         Dim Form = UsersWindow()
         Form.CB_BlockedUsers.Checked = False
         Try
-            Assert.Equal({"100", "Page 1 of 2", "Users: 1 - 100 of 108", "Removed Users: 0"},
+            Assert.Equal({"100", "Page 1 of 2", "Users: 1 - 100 of 108 (filtered)", "Removed Users: 0"},
                          {Form.LV_LicUsers.Items.Count.ToString(), Form.Label_Page.Text, Form.TS_StatusLabelOverallItems.Text, Form.TS_SL_BlockedCount.Text})
             Form.btn_PageNext.PerformClick()
             Assert.Equal({"8", "Page 2 of 2", "Users: 101 - 108 of 108", "Enabled Users: 72", "Disabled Users: 36", "Removed Users: 0"},
@@ -143,8 +143,14 @@ Public Class UsersTests
         Dim Form = UsersWindow()
         Dim Report = Path.Combine(Environment.GetEnvironmentVariable("RENRONO_MACHINE"), "UserExport.mht")
         RenroNo.CreateUserListReport.CustomLogo = New Drawing.Bitmap(40, 20)
+        Form.TPUserList(0).ADSI_DisplayName = "Ольга Smirnova & Co <Sales>"
         RenroNo.CreateUserListReport.CreateUserListReportInvoke(False, True, 1, Report)
         Dim Mht = File.ReadAllText(Report)
+        ' The name as text of the page, in UTF-8 as declared, with the MIME header first.
+        Assert.Contains("Ольга Smirnova & Co <Sales>", Net.WebUtility.HtmlDecode(Mht))
+        Assert.DoesNotContain("<Sales>", Mht)
+        Assert.Contains("charset=""utf-8""", Mht)
+        Assert.Equal(AscW("M"c), File.ReadAllBytes(Report)(0))
         Assert.Equal(120, (Mht.Length - Mht.Replace("<tr><td><p><IMG", "").Length) \ "<tr><td><p><IMG".Length)
         Assert.Contains("Content-Location: file:///C:/res/Logo.png" & vbNewLine & vbNewLine & RenroNo.ImageConverter.ImageToBase64String(RenroNo.CreateUserListReport.CustomLogo), Mht)
 
