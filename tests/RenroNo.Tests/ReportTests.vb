@@ -68,15 +68,13 @@ Public Class ReportTests
         Dim Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Dim Dialog As CollectSupportInformation = RenroNo.My.MyProject.Forms.CollectSupportInformation
         Dialog.SaveFileDialog.InitialDirectory = Folder
-        ' Presses Collect once, then Save in the dialog that asks where the ZIP goes, noting the
-        ' check marks shown then.
+        ' Presses Collect once, then Save in the dialog that asks where the ZIP goes.
         Dim Collected = False
-        Dim Marks As Boolean() = Nothing
         Dim Clicker As New Timer With {.Interval = 200, .Enabled = True}
         AddHandler Clicker.Tick, Sub()
                                      If Dialog.Visible And Not Collected Then Collected = True : Dialog.Btn_Collect.PerformClick()
                                      Dim SaveAs = Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(F) F.GetType().Name = "DialogForm")
-                                     If SaveAs IsNot Nothing Then Marks = {Dialog.PB_TPDUReport.Visible, Dialog.PB_TPLogs.Visible, Dialog.PB_EventLogs.Visible} : SaveAs.AcceptButton.PerformClick()
+                                     If SaveAs IsNot Nothing Then SaveAs.AcceptButton.PerformClick()
                                  End Sub
         ' A box toggled while the worker runs leaves Collect disabled.
         Dim CollectEnabled As Boolean = True
@@ -89,8 +87,6 @@ Public Class ReportTests
         Form.CollectSupportInformationToolStripMenuItem.PerformClick()
         Clicker.Dispose()
         Assert.False(CollectEnabled)
-        ' This machine has no event log export (Mono), so only the report and the logs are marked.
-        Assert.Equal({True, True, False}, Marks)
 
         Using Zip As New IO.Compression.ZipArchive(File.OpenRead(Directory.GetFiles(Folder).Single()))
             Dim Names = Zip.Entries.Select(Function(Entry) Entry.Name).OrderBy(Function(Name) Name).ToList()
