@@ -32,11 +32,7 @@ Public Class LicensesTests
         Dim Form = ScanTests.ScannedForm1()
         Form.TabControl1.SelectedTab = Form.LicensesTab
         Form.btn_LSSync.PerformClick()
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Form.btn_LSSync.Enabled Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        ScanTests.Pump(Function() Form.btn_LSSync.Enabled)
         Assert.Equal({"DTE-50U-7KQ2M-R8XW4-HN3PV;R-4471-2290-8815;A-93KD-22LX-71QP;19700101000000.000000+000",
                       "DTE-25U-3MZ8P-Q1VB6-WT5KD;R-4471-2290-9032;;20270301000000.000000+000",
                       "DMP-SUB-6YT3R-E2WQ9-P0LK8;subscription;;20280101000000.000000+000",

@@ -73,11 +73,7 @@ Public Class LoggingTests
             Form.btn_LoggingApply.PerformClick()
             Assert.False(Form.btn_LoggingApplySvcRestart.Enabled)
             Form.btn_LoggingApplySvcRestart.PerformClick()
-            Dim Deadline As Date = Now.AddMinutes(1)
-            Do Until Form.btnRestartService.Enabled Or Now > Deadline
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Loop
+            ScanTests.Pump(Function() Form.btnRestartService.Enabled)
         Finally
             Control.CheckForIllegalCrossThreadCalls = False
         End Try

@@ -2,14 +2,6 @@ Imports RenroNo
 
 Public Class ReportTests
 
-    Private Shared Sub Pump(Done As Func(Of Boolean))
-        Dim Deadline = Date.Now.AddSeconds(60)
-        Do Until Done() OrElse Date.Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     <Fact>
     Public Sub ReportHoldsEveryTabAndEmbedsItsImages()
         Dim Form = ScanTests.ScannedForm1()
@@ -46,17 +38,17 @@ Public Class ReportTests
         Dim Form = ScanTests.ScannedForm1()
         Form.TabControl1.SelectedTab = Form.VersionTab
         Form.TB_Search.Text = "view\.dll$"
-        Pump(Function() Form.LV_Version.Items.Count = 1)
+        ScanTests.Pump(Function() Form.LV_Version.Items.Count = 1)
         Assert.EndsWith("TPView.dll", Form.LV_Version.Items.Cast(Of ListViewItem).Single().Text)
         Assert.False(Form.label_VersionInfoWarning.Visible)
 
         Form.TB_Search.Text = "["
-        Pump(Function() Form.label_VersionInfoWarning.Visible)
+        ScanTests.Pump(Function() Form.label_VersionInfoWarning.Visible)
         Assert.True(Form.pb_VersionInfoWarning.Visible)
         Assert.Empty(Form.LV_Version.Items)
 
         Form.TB_Search.Text = ""
-        Pump(Function() Form.LV_Version.Items.Count > 1)
+        ScanTests.Pump(Function() Form.LV_Version.Items.Count > 1)
         Assert.False(Form.label_VersionInfoWarning.Visible)
     End Sub
 

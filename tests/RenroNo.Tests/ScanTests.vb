@@ -20,6 +20,18 @@ Public Class ScanTests
         Return Form
     End Function
 
+    ''' <summary>
+    ''' Lets this thread handle the window's messages, as the program's UI thread does, until Done
+    ''' holds or a minute has passed.
+    ''' </summary>
+    Friend Shared Sub Pump(Done As Func(Of Boolean))
+        Dim Deadline = Date.Now.AddSeconds(60)
+        Do Until Done() OrElse Date.Now > Deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
     Private Shared Function Texts(List As ListView) As String()
         Return List.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
     End Function
@@ -44,11 +56,7 @@ Public Class ScanTests
         Form.TabControl1.SelectedTab = Form.DalroToLoggingTab
         Form.LV_Services.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "DalroTo Transport Service").Selected = True
         Form.btnRestartService.PerformClick()
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Form.TS_LabelStatus.Text = "DalroTo Transport Service restarted" Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Pump(Function() Form.TS_LabelStatus.Text = "DalroTo Transport Service restarted")
         Assert.Contains("DalroTo Transport Service|Running", Texts(Form.LV_Services).Select(Function(r) r.Substring(0, r.LastIndexOf("|"))))
     End Sub
 
@@ -58,11 +66,7 @@ Public Class ScanTests
         Form.TSM_Rescan.PerformClick()
         Form.Close()
         Assert.True(Form.Visible And Not Form.TSM_Rescan.Enabled)
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Form.IsDisposed Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Pump(Function() Form.IsDisposed)
         Assert.True(Form.IsDisposed And Form.TSM_Rescan.Enabled)
     End Sub
 
@@ -153,11 +157,7 @@ Public Class ScanTests
                                                   RenroNo.Software.GetSoftwareInvoke()
                                                   RenroNo.CreateReport.CreateTPDUReportInvoke(ReportPath)
                                               End Sub)
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Worker.IsCompleted Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        Pump(Function() Worker.IsCompleted)
         Assert.True(Worker.IsCompleted)
         Assert.Contains(Texts(Form.LV_Products), Function(r) r.StartsWith("DalroTo Engine|64bit|"))
         Assert.Contains(Form.ComputerName.Text, File.ReadAllText(ReportPath))

@@ -12,11 +12,7 @@ Public Class UsersTests
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim Form As RenroNo.TPUsers = RenroNo.My.MyProject.Forms.TPUsers
         If Form.Visible Then Form.TSM_Refresh.PerformClick() Else Form.Show()
-        Dim Deadline As Date = Now.AddMinutes(1)
-        Do Until Form.TSM_Refresh.Enabled Or Now > Deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
+        ScanTests.Pump(Function() Form.TSM_Refresh.Enabled)
         Return Form
     End Function
 
