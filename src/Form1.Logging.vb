@@ -1118,7 +1118,8 @@ Partial Public Class Form1
     ''' and of each checked row when the log folder changed: debug values under
     ''' SOFTWARE\DalroTo\Debug for registry modules, the configuration file for NLog and Serilog
     ''' components. The service that loads a changed component is marked for a restart. The log
-    ''' folder is saved and the rows are read again. Form1.5 calls this through PerformClick.
+    ''' folder is saved and the rows are read again. btn_LoggingApplySvcRestart_Click calls this
+    ''' through PerformClick.
     ''' </summary>
     Private Sub btn_LoggingApply_Click(sender As Object, e As EventArgs) Handles btn_LoggingApply.Click
 
