@@ -13,10 +13,6 @@ Imports System.Net.Mime
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "NEW CODE"
-
-    ' Vars for TAB "Logging"
-
 #Region "Logging Functions"
 
     ''' <summary>
@@ -1094,7 +1090,7 @@ Partial Public Class Form1
     ''' Enable All and Disable All of cms_Logging check or uncheck every available row, like the
     ''' check box above the list. Rows of components that are not installed stay as they are.
     ''' </summary>
-    Private Sub EnableAll_Click(sender As Object, e As EventArgs) Handles EnableAll.Click, DisableAll.Click
+    Private Sub EnableOrDisableAll_Click(sender As Object, e As EventArgs) Handles EnableAll.Click, DisableAll.Click
         For Each LVI As ListViewItem In LV_Logging.Items
             If LVI.Group Is LVLogGroup_Available Then LVI.Checked = (sender Is EnableAll)
         Next
@@ -1242,8 +1238,6 @@ Partial Public Class Form1
     Private Sub OpenLogFileLocation_Click(sender As Object, e As EventArgs) Handles OpenLogFileLocation.Click
         Process.Start("explorer.exe", """" & TPLogDir & """")
     End Sub
-
-#End Region
 
 #End Region
 

@@ -37,8 +37,7 @@ Partial Public Class Form1
         ' This expects at least one list item. With zero items the division gives infinity, and
         ' CInt cannot convert that.
         Dim Percentage As Double = (I / LV_Services.Items.Count) * 100
-        Dim x As Integer = CInt(Percentage)
-        bgw_RestartServices.ReportProgress(x, "Restarting " & [Service].DisplayName)
+        bgw_RestartServices.ReportProgress(CInt(Percentage), "Restarting " & [Service].DisplayName)
 
         Try
             Dim DependentRunningServices As New List(Of ServiceController)

@@ -67,7 +67,6 @@ Partial Public Class Form1
     ''' Licenses and User_ModeDumps state.
     ''' </summary>
     Private Sub BackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker.RunWorkerCompleted
-        Dim UseStyledExtensions As Boolean = True
         btn_AddProcess.Enabled = True
         btnElevatedPrivileges.Enabled = True
         btn_LicElevatedPrivileges.Enabled = True
@@ -287,22 +286,22 @@ Partial Public Class Form1
                                 ' The same header from both sources therefore ends up in separate
                                 ' groups. The name lookup returns Nothing when no group has that
                                 ' name yet.
-                                Dim _lG = LV_Licenses.Groups(Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')")
-                                If _lG Is Nothing Then 'when no group exists, add that group and last item cache
-                                    Dim _lG1 As New ListViewGroup(Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')", Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')")
-                                    LV_Licenses.Groups.Add(_lG1)
-                                    item.Group = _lG1
-                                    LastItem_Group = _lG1
+                                Dim ExistingGroup = LV_Licenses.Groups(Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')")
+                                If ExistingGroup Is Nothing Then 'when no group exists, add that group and last item cache
+                                    Dim NewGroup As New ListViewGroup(Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')", Licenses.LV_LicGroupList(_Temp).Header & "  (License Server: '" & Licenses.LicenseServer & "')")
+                                    LV_Licenses.Groups.Add(NewGroup)
+                                    item.Group = NewGroup
+                                    LastItem_Group = NewGroup
                                 Else 'when group exists, just add to last group
                                     item.Group = LastItem_Group
                                 End If
                             ElseIf Licenses.LicIsFromLSList(_Temp) = False Then
-                                Dim _lG = LV_Licenses.Groups(Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)")
-                                If _lG Is Nothing Then 'when no group exists, add that group and last item cache
-                                    Dim _lG1 As New ListViewGroup(Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)", Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)")
-                                    LV_Licenses.Groups.Add(_lG1)
-                                    LastItem_Group = _lG1
-                                    item.Group = _lG1
+                                Dim ExistingGroup = LV_Licenses.Groups(Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)")
+                                If ExistingGroup Is Nothing Then 'when no group exists, add that group and last item cache
+                                    Dim NewGroup As New ListViewGroup(Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)", Licenses.LV_LicGroupList(_Temp).Header & "  (on Localhost)")
+                                    LV_Licenses.Groups.Add(NewGroup)
+                                    LastItem_Group = NewGroup
+                                    item.Group = NewGroup
                                 Else 'when group exists, just add to last group
                                     item.Group = LastItem_Group
                                 End If
@@ -591,14 +590,14 @@ Partial Public Class Form1
             End If
             LV_Processes.SelectedItems(0).Remove()
         Catch ex As Exception
-            MsgBox(ErrorToString(), 16, "Error")
+            MsgBox(ErrorToString(), MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
     ''' <summary>
     ''' The Open File Location menu is offered only while a row of the list is selected.
     ''' </summary>
-    Private Sub LV_Dumps_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Dumps.MouseUp, LV_Version.MouseUp
+    Private Sub FileLists_MouseUp(sender As Object, e As MouseEventArgs) Handles LV_Dumps.MouseUp, LV_Version.MouseUp
         Dim List As ListView = CType(sender, ListView)
         If List.SelectedItems.Count = 0 Then
             List.ContextMenuStrip = Nothing
