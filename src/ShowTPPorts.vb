@@ -17,7 +17,7 @@ Public Class ShowTPPorts
     Public Delegate Sub BeginSearchDelegate()
 
 
-    Private Sub TPPorts_Load() Handles MyBase.Load
+    Private Sub ShowTPPorts_Load() Handles MyBase.Load
         Form1.SetWindowTheme(LV_TPPorts.Handle, "explorer", Nothing)
 
         ' Create an instance of a ListView column sorter and assign it 
@@ -34,12 +34,11 @@ Public Class ShowTPPorts
         ' This rebuilds only from what TPPortCollection already holds and ignores the current
         ' filter text.
         For Each TPPort As TPPort In TPPorts.TPPortCollection
-            Dim LVItem As New ListViewItem
-            AddTPPortsToListView(TPPort, LVItem)
+            AddTPPortToListView(TPPort, New ListViewItem)
         Next
     End Sub
 
-    Private Sub AddTPPortsToListView(ByVal TPPort As TPPort, ByVal LVItem As ListViewItem)
+    Private Sub AddTPPortToListView(ByVal TPPort As TPPort, ByVal LVItem As ListViewItem)
 
         LVItem.ImageIndex = 0
         LVItem.Text = TPPort.Name
@@ -98,7 +97,7 @@ Public Class ShowTPPorts
     End Sub
 
     ' Fires when it acquires focus.
-    Private Sub TB_Search_KeyPress(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_Search.Enter
+    Private Sub TB_Search_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_Search.Enter
         If TB_Search.Text = strDefaultSearchText Then
             TB_Search.Text = ""
             ' Changing forcolor.
@@ -106,7 +105,7 @@ Public Class ShowTPPorts
         End If
     End Sub
     ' Fires when control loses focus.
-    Private Sub TB_Search_MouseUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_Search.Leave
+    Private Sub TB_Search_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TB_Search.Leave
         If TB_Search.Text = "" Then
             TB_Search.Text = strDefaultSearchText
             ' Changing forecolor.
@@ -128,7 +127,7 @@ Public Class ShowTPPorts
     End Sub
 
 
-    Private Sub MyTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles TypeTimer.Elapsed
+    Private Sub TypeTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles TypeTimer.Elapsed
         If Me.InvokeRequired Then
             ' Marshalls the call onto the GUI thread, from the thread that raised the elapsed event.
             Me.Invoke(New BeginSearchDelegate(AddressOf BeginSearch))
@@ -161,8 +160,8 @@ Public Class ShowTPPorts
                     'Add matching entries to the list view
                     For Each TPPort As TPPort In TPPorts.TPPortCollection
                         If regexObj.IsMatch(TPPort.Name) Then
-                            Me.AddTPPortsToListView(TPPort,
-                                                    New ListViewItem)
+                            Me.AddTPPortToListView(TPPort,
+                                                   New ListViewItem)
                         End If
                     Next
                 Catch ex As Exception
@@ -216,13 +215,12 @@ Public Class ShowTPPorts
     Private Sub LV_TPPorts_ItemSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV_TPPorts.ItemSelectionChanged
         If Me.LV_TPPorts.SelectedItems.Count > 0 Then
             ' Only the first selected item drives the settings panels.
-            Dim Selected = Me.LV_TPPorts.SelectedItems(0).Text
-            Dim TPPort As TPPort
+            Dim SelectedName = Me.LV_TPPorts.SelectedItems(0).Text
 
             ' This relies on the item text equalling a port name exactly, case included. With
             ' duplicate names, only the first port in the collection is used.
-            TPPort = TPPorts.TPPortCollection.Find(Function(column As TPPort) _
-                column.Name.ToString.Equals(Selected.ToString))
+            Dim TPPort As TPPort = TPPorts.TPPortCollection.Find(Function(Port As TPPort) _
+                Port.Name.Equals(SelectedName))
             'Assign Protocol selected in listview possible values 1|2|3
             Select Case TPPort.Protocol
 

@@ -4,56 +4,50 @@ Imports System.ServiceProcess
 Imports Microsoft.Win32
 Module TPPorts
 
-    Private Searcher As New ManagementObjectSearcher
-    Private Collection As ManagementObjectCollection
-
     Public TPPortCollection As New List(Of TPPort)
 
-    Public Sub GetTPPorts(Optional ByVal ServerAdress As String = "Localhost")
+    Public Sub GetTPPorts(Optional ByVal ServerAddress As String = "Localhost")
         ' The list is cleared before the query runs. After a failure it is empty or holds only the
         ' unsorted ports read before the error, never the previous results.
         TPPortCollection.Clear()
         Dim options As New ConnectionOptions
-        Dim objScope As ManagementScope
         ' The remote WMI connection impersonates the caller and asks for packet-level
         ' authentication.
         options.Impersonation = ImpersonationLevel.Impersonate
         options.Authentication = AuthenticationLevel.Packet
-        Dim strName As String
-        Dim strBandwidth As Integer
-        Dim strBandwidthCtrlEnabled As Boolean
-        Dim strDeleteErrJobs As Boolean
-        Dim strIsVCGPort As Boolean
-        Dim strLogJobStatistic As Boolean
-        Dim strPackageSize As Integer
-        Dim strProtocol As Integer
-        Dim strUseEncryption As Boolean
-        Dim strUseBilling As Boolean
+        Dim PortName As String
+        Dim Bandwidth As Integer
+        Dim BandwidthCtrlEnabled As Boolean
+        Dim DeleteErrJobs As Boolean
+        Dim IsVCGPort As Boolean
+        Dim LogJobStatistic As Boolean
+        Dim PackageSize As Integer
+        Dim Protocol As Integer
+        Dim UseEncryption As Boolean
+        Dim UseBilling As Boolean
         Try
-            objScope = New System.Management.ManagementScope("\\" & ServerAdress & "\root\ThinPrint", options)
-            Dim objQuery As New System.Management.ObjectQuery("SELECT * FROM TPSrv")
-            Dim objSearch As New System.Management.ManagementObjectSearcher(objScope, objQuery)
+            Dim objScope As New System.Management.ManagementScope("\\" & ServerAddress & "\root\ThinPrint", options)
+            Dim objSearch As New System.Management.ManagementObjectSearcher(objScope, New System.Management.ObjectQuery("SELECT * FROM TPSrv"))
             objSearch.Options.UseAmendedQualifiers = True
             ' Only on a cluster is the server name also passed to the provider, as the
             ' "TPServerName" context value.
             If ShowTPPorts.IsMSCluster = True Then
-                objSearch.Options.Context.Add("TPServerName", ServerAdress)
+                objSearch.Options.Context.Add("TPServerName", ServerAddress)
             End If
-            Collection = objSearch.Get
-            For Each objitem As ManagementBaseObject In Collection
+            For Each objitem As ManagementBaseObject In objSearch.Get
                 ' Each value arrives as Object and is converted on assignment. A null property
                 ' becomes 0 or False, and a value that cannot convert throws and ends the loop.
-                strName = objitem.GetPropertyValue("PortName")
-                strBandwidth = objitem.GetPropertyValue("Bandwidth")
-                strBandwidthCtrlEnabled = objitem.GetPropertyValue("BandwidthCtrlEnabled")
-                strDeleteErrJobs = objitem.GetPropertyValue("DeleteErrJobs")
-                strIsVCGPort = objitem.GetPropertyValue("IsVCGPort")
-                strLogJobStatistic = objitem.GetPropertyValue("LogJobStatistic")
-                strPackageSize = objitem.GetPropertyValue("PackageSize")
-                strProtocol = objitem.GetPropertyValue("Protocol")
-                strUseEncryption = objitem.GetPropertyValue("UseEncryption")
-                strUseBilling = objitem.GetPropertyValue("UseBilling")
-                TPPortCollection.Add(New TPPort(strName, strBandwidth, strBandwidthCtrlEnabled, strDeleteErrJobs, strIsVCGPort, strLogJobStatistic, strPackageSize, strProtocol, strUseEncryption, strUseBilling))
+                PortName = objitem.GetPropertyValue("PortName")
+                Bandwidth = objitem.GetPropertyValue("Bandwidth")
+                BandwidthCtrlEnabled = objitem.GetPropertyValue("BandwidthCtrlEnabled")
+                DeleteErrJobs = objitem.GetPropertyValue("DeleteErrJobs")
+                IsVCGPort = objitem.GetPropertyValue("IsVCGPort")
+                LogJobStatistic = objitem.GetPropertyValue("LogJobStatistic")
+                PackageSize = objitem.GetPropertyValue("PackageSize")
+                Protocol = objitem.GetPropertyValue("Protocol")
+                UseEncryption = objitem.GetPropertyValue("UseEncryption")
+                UseBilling = objitem.GetPropertyValue("UseBilling")
+                TPPortCollection.Add(New TPPort(PortName, Bandwidth, BandwidthCtrlEnabled, DeleteErrJobs, IsVCGPort, LogJobStatistic, PackageSize, Protocol, UseEncryption, UseBilling))
             Next
             ' Names are ordered with culture-sensitive string comparison.
             TPPortCollection.Sort(Function(x, y) x.Name.CompareTo(y.Name))
