@@ -26,7 +26,7 @@ Partial Class SelectProcesses
         Me.LV_SelectProcess = New RenroNo.ListViewDoubleBuffered()
         Me.SelectProcess_ProcessName = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.btn_SelectProcessAdd = New System.Windows.Forms.Button()
-        Me.btn_SelectServiceCancel = New System.Windows.Forms.Button()
+        Me.btn_SelectProcessCancel = New System.Windows.Forms.Button()
         Me.LabelComputerName_ListView = New System.Windows.Forms.Label()
         Me.CB_IncludePageHeap = New System.Windows.Forms.CheckBox()
         Me.Recommended = New System.Windows.Forms.Label()
@@ -67,14 +67,14 @@ Partial Class SelectProcesses
         Me.btn_SelectProcessAdd.Text = "Add"
         Me.btn_SelectProcessAdd.UseVisualStyleBackColor = True
         '
-        'btn_SelectServiceCancel
+        'btn_SelectProcessCancel
         '
-        Me.btn_SelectServiceCancel.Location = New System.Drawing.Point(333, 205)
-        Me.btn_SelectServiceCancel.Name = "btn_SelectServiceCancel"
-        Me.btn_SelectServiceCancel.Size = New System.Drawing.Size(75, 23)
-        Me.btn_SelectServiceCancel.TabIndex = 2
-        Me.btn_SelectServiceCancel.Text = "Cancel"
-        Me.btn_SelectServiceCancel.UseVisualStyleBackColor = True
+        Me.btn_SelectProcessCancel.Location = New System.Drawing.Point(333, 205)
+        Me.btn_SelectProcessCancel.Name = "btn_SelectProcessCancel"
+        Me.btn_SelectProcessCancel.Size = New System.Drawing.Size(75, 23)
+        Me.btn_SelectProcessCancel.TabIndex = 2
+        Me.btn_SelectProcessCancel.Text = "Cancel"
+        Me.btn_SelectProcessCancel.UseVisualStyleBackColor = True
         '
         'LabelComputerName_ListView
         '
@@ -167,7 +167,7 @@ Partial Class SelectProcesses
         Me.Controls.Add(Me.Recommended)
         Me.Controls.Add(Me.CB_IncludePageHeap)
         Me.Controls.Add(Me.LabelComputerName_ListView)
-        Me.Controls.Add(Me.btn_SelectServiceCancel)
+        Me.Controls.Add(Me.btn_SelectProcessCancel)
         Me.Controls.Add(Me.btn_SelectProcessAdd)
         Me.Controls.Add(Me.LV_SelectProcess)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
@@ -184,7 +184,7 @@ Partial Class SelectProcesses
 
     End Sub
     Friend WithEvents btn_SelectProcessAdd As System.Windows.Forms.Button
-    Friend WithEvents btn_SelectServiceCancel As System.Windows.Forms.Button
+    Friend WithEvents btn_SelectProcessCancel As System.Windows.Forms.Button
     Friend WithEvents LabelComputerName_ListView As System.Windows.Forms.Label
     Friend WithEvents LV_SelectProcess As ListViewDoubleBuffered
     Friend WithEvents SelectProcess_ProcessName As System.Windows.Forms.ColumnHeader

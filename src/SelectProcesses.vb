@@ -10,8 +10,6 @@ Imports System.ServiceProcess
 Imports Microsoft.Win32
 Public Class SelectProcesses
 
-    Dim SelectedProcess As ServiceProcess.ServiceController
-
     Private Sub SelectProcesses_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Form1.SetWindowTheme(LV_SelectProcess.Handle, "explorer", Nothing)
@@ -19,16 +17,15 @@ Public Class SelectProcesses
         LV_SelectProcess.DoubleBufferedPublic = True
         LV_SelectProcess.Items.Clear()
         TB_ProcessName.Clear()
-        Dim processes() As Process = Process.GetProcesses()
         Dim uniqueProcessNames As New List(Of String)
         ' Duplicate check for instanced processes
-        For Each tmpprocess As Process In processes
+        For Each RunningProcess As Process In Process.GetProcesses()
             Try
-                If Not uniqueProcessNames.Contains(tmpprocess.ProcessName) Then
-                    uniqueProcessNames.Add(tmpprocess.ProcessName)
+                If Not uniqueProcessNames.Contains(RunningProcess.ProcessName) Then
+                    uniqueProcessNames.Add(RunningProcess.ProcessName)
                     ' ProcessName has no extension; ".exe" is appended because the registry keys are
                     ' named by image file name.
-                    LV_SelectProcess.Items.Add(tmpprocess.ProcessName & ".exe", 15)
+                    LV_SelectProcess.Items.Add(RunningProcess.ProcessName & ".exe", 15)
                 End If
             Catch ex As InvalidOperationException
                 ' The process has ended since GetProcesses, so it has no name to list.
@@ -65,7 +62,7 @@ Public Class SelectProcesses
             If Form1.LV_Processes.Items.Count > 0 Then
                 ' Only an entry with the whole name, in any case, blocks the add.
                 If Form1.LV_Processes.FindItemWithText(TB_ProcessName.Text.Trim(), False, 0, False) IsNot Nothing Then
-                    MsgBox(TB_ProcessName.Text.Trim() & " has already been added.", 64 + 0)
+                    MsgBox(TB_ProcessName.Text.Trim() & " has already been added.", MsgBoxStyle.Information)
                     Exit Sub
                 End If
             End If
@@ -73,19 +70,18 @@ Public Class SelectProcesses
             Dim lvi As New ListViewItem(TB_ProcessName.Text.Trim(), 15)
 
             'Configure Crash Dump
-            Dim Registry64Bit As RegistryKey
             ' The 64-bit view is opened explicitly so a 32-bit build does not write under
             ' WOW6432Node.
-            Registry64Bit = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
+            Dim Registry64Bit As RegistryKey = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
 
-            Dim RegistryKey64Bit As RegistryKey = Registry64Bit.OpenSubKey("SOFTWARE\Microsoft\Windows\Windows Error Reporting\", True)
-            Dim LocalDumpsBit As RegistryKey = RegistryKey64Bit.CreateSubKey("LocalDumps\" & TB_ProcessName.Text.Trim())
-            LocalDumpsBit.SetValue("DumpCount", "10", RegistryValueKind.DWord)
+            Dim WERKey As RegistryKey = Registry64Bit.OpenSubKey("SOFTWARE\Microsoft\Windows\Windows Error Reporting\", True)
+            Dim ProcessDumpKey As RegistryKey = WERKey.CreateSubKey("LocalDumps\" & TB_ProcessName.Text.Trim())
+            ProcessDumpKey.SetValue("DumpCount", "10", RegistryValueKind.DWord)
             ' DumpType 2 asks Windows Error Reporting for full dumps, and DumpCount 10 keeps at
             ' most ten of them.
-            LocalDumpsBit.SetValue("DumpType", "2", RegistryValueKind.DWord)
+            ProcessDumpKey.SetValue("DumpType", "2", RegistryValueKind.DWord)
 
-            LocalDumpsBit.Close()
+            ProcessDumpKey.Close()
             ' The entry is added once its dump settings are written, so a failed write leaves no
             ' row for it and the form stays open.
             Form1.LV_Processes.Items.Add(lvi)
@@ -93,26 +89,26 @@ Public Class SelectProcesses
             If CB_IncludePageHeap.Checked = True Then
                 lvi.SubItems.Add("Yes")
 
-                Dim PageHeap64Bit As RegistryKey = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64).OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Image File Execution Options\", True)
-                Dim NSLookup As RegistryKey = PageHeap64Bit.CreateSubKey(TB_ProcessName.Text.Trim())
-                ' 33554432 is 0x02000000, the GlobalFlag bit that turns on page heap; Windows
+                Dim ImageFileExecutionOptions As RegistryKey = RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64).OpenSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion\Image File Execution Options\", True)
+                Dim ImageOptions As RegistryKey = ImageFileExecutionOptions.CreateSubKey(TB_ProcessName.Text.Trim())
+                ' PageHeapGlobalFlag is the GlobalFlag bit that turns on page heap; Windows
                 ' reads these values only at process start, hence the restart prompt.
-                NSLookup.SetValue("GlobalFlag", "33554432", RegistryValueKind.DWord)
-                NSLookup.SetValue("PageHeapFlags", "3", RegistryValueKind.DWord)
-                NSLookup.Close()
+                ImageOptions.SetValue("GlobalFlag", PageHeapGlobalFlag, RegistryValueKind.DWord)
+                ImageOptions.SetValue("PageHeapFlags", "3", RegistryValueKind.DWord)
+                ImageOptions.Close()
 
-                MsgBox("Please restart " & TB_ProcessName.Text.Trim() & " to enable Page Heap verification.", 64 + 0, "Restart Required")
+                MsgBox("Please restart " & TB_ProcessName.Text.Trim() & " to enable Page Heap verification.", MsgBoxStyle.Information, "Restart Required")
             Else
                 lvi.SubItems.Add("No")
             End If
 
             Me.Close()
         Catch ex As Exception
-            MsgBox(ErrorToString(), 16, "Error")
+            MsgBox(ErrorToString(), MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
-    Private Sub btn_SelectServiceCancel_Click(sender As Object, e As EventArgs) Handles btn_SelectServiceCancel.Click
+    Private Sub btn_SelectProcessCancel_Click(sender As Object, e As EventArgs) Handles btn_SelectProcessCancel.Click
         Me.Close()
     End Sub
 End Class

@@ -9,7 +9,7 @@ Module User_ModeDumps
     ''' <summary>
     ''' 0x02000000, the GlobalFlag bit that turns on page heap (written by SelectProcesses).
     ''' </summary>
-    Private Const PageHeapGlobalFlag As Integer = &H2000000
+    Friend Const PageHeapGlobalFlag As Integer = &H2000000
 
     ''' <summary>
     ''' Parallel lists: index n in both describes the same process.
