@@ -5,7 +5,7 @@ Imports Microsoft.Win32
 
 Module Logging
 
-    Dim regKeyExist As RegistryKey
+    Dim OpenedRegKey As RegistryKey
     Public TPKey As RegistryKey
     ''' <summary>
     ''' Positions of the product icons in Form1.ImageList, used by the Installed Products list.
@@ -23,15 +23,15 @@ Module Logging
     ''' </summary>
     ''' <param name="RegistryHive">The registry hive to search within (e.g., HKEY_LOCAL_MACHINE, HKEY_CURRENT_USER).</param>
     ''' <param name="SubKey">The path to the subkey to check for existence.</param>
-    ''' <param name="checkPermissons">Specifies whether write permissions are required when opening the subkey.</param>
+    ''' <param name="checkPermissions">Specifies whether write permissions are required when opening the subkey.</param>
     ''' <param name="requiredPermissions">The required permissions when opening the subkey.</param>
     ''' <param name="RegistryView">The registry view to use (32-bit or 64-bit) when searching for the subkey.</param>
     ''' <returns>True if the specified registry key exists, False otherwise.</returns>
-    Public Function CheckIfRegKeyExist(ByVal RegistryHive As Microsoft.Win32.RegistryHive, ByVal SubKey As String, ByVal checkPermissons As Microsoft.Win32.RegistryKeyPermissionCheck, ByVal requiredPermissions As System.Security.AccessControl.RegistryRights, ByVal RegistryView As Microsoft.Win32.RegistryView) As Boolean
+    Public Function CheckIfRegKeyExist(ByVal RegistryHive As Microsoft.Win32.RegistryHive, ByVal SubKey As String, ByVal checkPermissions As Microsoft.Win32.RegistryKeyPermissionCheck, ByVal requiredPermissions As System.Security.AccessControl.RegistryRights, ByVal RegistryView As Microsoft.Win32.RegistryView) As Boolean
         Try
             ' The opened key stays referenced in the module field after the call.
-            regKeyExist = RegistryKey.OpenBaseKey(RegistryHive, RegistryView).OpenSubKey(SubKey, checkPermissons, requiredPermissions)
-            If regKeyExist Is Nothing Then
+            OpenedRegKey = RegistryKey.OpenBaseKey(RegistryHive, RegistryView).OpenSubKey(SubKey, checkPermissions, requiredPermissions)
+            If OpenedRegKey Is Nothing Then
                 Return False
             Else
                 Return True
@@ -322,7 +322,6 @@ Module Logging
             Next
 
             'Find the existing <variable> node for the log path
-            variableNode = Nothing
             For Each element As Xml.XmlElement In XMLConfig.GetElementsByTagName("variable")
                 If element.GetAttribute("name") = "LogDirectory" Then
                     variableNode = element
@@ -481,14 +480,14 @@ Module Logging
     End Sub
 
     ''' <summary>
-    ''' Checks if logging is enabled in a SeriLog configuration file.
+    ''' Checks if logging is enabled in a Serilog configuration file.
     ''' </summary>
-    ''' <param name="SeriLogConfigPath">The path to the SeriLog configuration file.</param>
+    ''' <param name="SerilogConfigPath">The path to the Serilog configuration file.</param>
     ''' <returns>True if logging is enabled in the configuration, False otherwise.</returns>
-    Public Function CheckLoggingInSerilogConfig(ByVal SeriLogConfigPath As String) As Boolean
-        If IO.File.Exists(SeriLogConfigPath) Then
+    Public Function CheckLoggingInSerilogConfig(ByVal SerilogConfigPath As String) As Boolean
+        If IO.File.Exists(SerilogConfigPath) Then
             Dim XMLConfig = New System.Xml.XmlDocument()
-            XMLConfig.Load(SeriLogConfigPath)
+            XMLConfig.Load(SerilogConfigPath)
 
             ' Any add entry under appSettings counts as enabled, whatever its key.
             If XMLConfig.SelectSingleNode("configuration/appSettings/add") IsNot Nothing Then
@@ -502,7 +501,7 @@ Module Logging
     End Function
 
     ''' <summary>
-    ''' Enables logging for a SeriLog component by modifying or creating a configuration file directly. 
+    ''' Enables logging for a Serilog component by modifying or creating a configuration file directly. 
     ''' If an existing Serilog configuration file is found, it will be modified; 
     ''' otherwise, a new configuration file will be created.
     ''' </summary>
@@ -521,11 +520,11 @@ Module Logging
     End Sub
 
     ''' <summary>
-    ''' Disables logging for a SeriLog component by removing the appSettings section from the configuration file.
+    ''' Disables logging for a Serilog component by removing the appSettings section from the configuration file.
     ''' </summary>
     ''' <param name="TPLogDir">The directory where the log files are stored (not used in this method but included for consistency).</param>
-    ''' <param name="ComponentPath">The path to the SeriLog component's configuration file.</param>
-    ''' <param name="ComponentName">The name of the SeriLog component.</param>
+    ''' <param name="ComponentPath">The path to the Serilog component's configuration file.</param>
+    ''' <param name="ComponentName">The name of the Serilog component.</param>
     ''' <param name="PersistentFile">Indicates whether to persist the configuration file by removing the appSettings section (default is False).</param>
     Public Sub DisableLoggingInSerilogConfig(ByVal TPLogDir As String, ByVal ComponentPath As String, ByVal ComponentName As String, Optional ByVal PersistentFile As Boolean = False)
         ' Persistent mode removes the whole appSettings section, including entries unrelated to
@@ -547,11 +546,11 @@ Module Logging
     End Sub
 
     ''' <summary>
-    ''' Modifies the configuration file for a SeriLog component by updating or adding appSettings for file-based logging.
+    ''' Modifies the configuration file for a Serilog component by updating or adding appSettings for file-based logging.
     ''' </summary>
     ''' <param name="TPLogDir">The directory where the log files are stored.</param>
-    ''' <param name="ComponentPath">The path to the SeriLog component's configuration file.</param>
-    ''' <param name="ComponentName">The name of the SeriLog component.</param>
+    ''' <param name="ComponentPath">The path to the Serilog component's configuration file.</param>
+    ''' <param name="ComponentName">The name of the Serilog component.</param>
     Public Sub ChangeLoggingInSerilogConfig(ByVal TPLogDir As String, ByVal ComponentPath As String, ByVal ComponentName As String)
         'Remove Serilog Logging from Config file if exist
         DisableLoggingInSerilogConfig(TPLogDir, ComponentPath, ComponentName, True)
@@ -562,7 +561,7 @@ Module Logging
         ' always rebuilt from scratch.
         LogDocument.Load(ComponentPath + "\" + ComponentName + ".exe.config")
 
-        ' Add appSettings for file logging for SeriLog if it doesn't exist
+        ' Add appSettings for file logging for Serilog if it doesn't exist
         Dim logNode As Xml.XmlNode = LogDocument.SelectSingleNode("configuration/appSettings")
 
         If logNode Is Nothing Then
@@ -603,11 +602,11 @@ Module Logging
     End Sub
 
     ''' <summary>
-    ''' Creates a new configuration file for a SeriLog component with file logging enabled.
+    ''' Creates a new configuration file for a Serilog component with file logging enabled.
     ''' </summary>
     ''' <param name="TPLogDir">The directory where the log files are stored.</param>
-    ''' <param name="ComponentPath">The path to the SeriLog component's configuration file.</param>
-    ''' <param name="ComponentName">The name of the SeriLog component.</param>
+    ''' <param name="ComponentPath">The path to the Serilog component's configuration file.</param>
+    ''' <param name="ComponentName">The name of the Serilog component.</param>
     Public Sub CreateSerilogConfig(ByVal TPLogDir As String, ByVal ComponentPath As String, ByVal ComponentName As String)
         ' This writes a complete config holding only the logging appSettings, replacing any file
         ' at this path.
@@ -662,7 +661,7 @@ Module Logging
     End Function
 
     ''' <summary>
-    ''' Enables logging for a SeriLog component by modifying a JSON configuration file. 
+    ''' Enables logging for a Serilog component by modifying a JSON configuration file. 
     ''' If logging is already enabled, it disables the existing logging configuration before enabling it again.
     ''' </summary>
     ''' <param name="TPLogDir">The directory where the log files should be stored for the Serilog logging.</param>
@@ -683,12 +682,12 @@ Module Logging
             Dim JsonContent As String = File.ReadAllText(JsonConfigPath)
 
             ' Create the Serilog configuration section
-            Dim logDirServilog As String = TPLogDir.Replace("\", "\\")
+            Dim logDirSerilog As String = TPLogDir.Replace("\", "\\")
             ' The text up to the last closing brace, minus trailing whitespace, decides whether a
             ' comma is needed. For `{}` this is just `{` (length 1), so no comma is added. For `{
             ' "A": 1 }` it is `{ "A": 1`, so the section is prefixed with a comma.
-            Dim tailpart As String = JsonContent.Substring(0, JsonContent.LastIndexOf("}")).TrimEnd()
-            Dim prefix As String = If(tailpart.Length > 1, ",", "")
+            Dim textBeforeLastBrace As String = JsonContent.Substring(0, JsonContent.LastIndexOf("}")).TrimEnd()
+            Dim prefix As String = If(textBeforeLastBrace.Length > 1, ",", "")
 
             ' Backslashes in the log folder are doubled for JSON escaping. For example, C:\Logs
             ' becomes `C:\\Logs\\Comp.log` in the path value.
@@ -697,7 +696,7 @@ Module Logging
                 "    ""WriteTo"": [{" & vbCrLf &
                 "        ""Name"": ""File""," & vbCrLf &
                 "        ""Args"": {" & vbCrLf &
-                "            ""path"": """ & logDirServilog & "\\" & ComponentName & ".log" & """," & vbCrLf &
+                "            ""path"": """ & logDirSerilog & "\\" & ComponentName & ".log" & """," & vbCrLf &
                 "            ""outputTemplate"": ""{Timestamp:yyyy-MM-dd HH:mm:ss.fff} [{Level:u3}] {Message}{NewLine}{Exception}""," & vbCrLf &
                 "            ""restrictedToMinimumLevel"": ""Verbose""" & vbCrLf &
                 "        }" & vbCrLf &
