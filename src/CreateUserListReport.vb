@@ -27,7 +27,6 @@ Module CreateUserListReport
 
     Public Sub CreateReport(ByVal IsFilteredUsers As Boolean, ByVal IsShowUserNames As Boolean, ByVal FileType As Integer, ByVal Path As String)
 
-        Dim ht As New Hashtable()
         Dim CurrentGroup As ListViewGroup = Nothing
         Dim LastGroup As ListViewGroup = Nothing
 
@@ -39,7 +38,6 @@ Module CreateUserListReport
         Dim TDStart As String = "<div class=3Dtable><table cellspacing=3D0 cellpadding=3D3><th align=3Dleft><font color=""#FF9900""><h4>"
         Dim TDEnd As String = "</h4></font></th><tr class=3Dcolumn>"
 
-        ht.Clear()
 
         ' Every user in a group has an equal key, and List.Sort is not stable, so order within a
         ' group is not preserved. Output order between groups follows LV_Groups, not this sort.

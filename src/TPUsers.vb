@@ -46,7 +46,7 @@ Public Class TPUsers
     Public IsFiltered As Boolean
     Public RequestForCloseForm As Boolean = False
 
-    Private Sub RefreshToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSM_Refresh.Click
+    Private Sub TSM_Refresh_Click(sender As Object, e As EventArgs) Handles TSM_Refresh.Click
         ' AddLicUsers appends to these two lists on every rebuild, so a refresh empties them
         ' first.
         LV_LicUserGroupList.Clear()
@@ -218,11 +218,10 @@ Public Class TPUsers
         ' The 64-bit registry view is read so that a 32-bit process still finds the key under the
         ' 64-bit hive.
         If Logging.CheckIfRegKeyExist(RegistryHive.LocalMachine, "SOFTWARE\DalroTo\CCLUCS", RegistryKeyPermissionCheck.Default, RegistryRights.ExecuteKey, RegistryView.Registry64) Then
-            Dim RegKey As Microsoft.Win32.RegistryKey
-            RegKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
+            Dim RegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry64)
             RegKey = RegKey.OpenSubKey("SOFTWARE\DalroTo\CCLUCS", RegistryKeyPermissionCheck.Default, RegistryRights.ExecuteKey)
             ' If the value is missing, the standard LDAP port 389 is used.
-            LDAPPort = RegKey.GetValue("LDAPPort", 389)
+            LDAPPort = RegKey.GetValue("LDAPPort", LDAPPort)
         End If
 
         If ObjectPath = "" Then
@@ -276,13 +275,13 @@ Public Class TPUsers
                     Exit Sub
                 End Try
 
-                For CollectionCount = 0 To ResultCollection.Count - 1 ' start counter at 0
+                For EntryIndex = 0 To ResultCollection.Count - 1 ' start counter at 0
 
                     ' Checked for every entry so that closing the form stops the enumeration
                     ' early. TPUserList then holds only the users read so far.
                     If RequestForCloseForm Then Exit For
 
-                    Dim UserEntry = ResultCollection(CollectionCount)
+                    Dim UserEntry = ResultCollection(EntryIndex)
                     ADSI_ObjectPath = UserEntry.Path
 
                     If UserEntry.Properties.Contains("displayName") Then
@@ -295,14 +294,14 @@ Public Class TPUsers
 
                         ' objectSid arrives as a byte array; offset 0 reads the SID from the start
                         ' of it.
-                        Dim ADSI_SID_Raw As New SecurityIdentifier(UserEntry.Properties("objectSID")(0), 0)
-                        ADSI_SID = ADSI_SID_Raw.ToString()
+                        Dim UserSid As New SecurityIdentifier(UserEntry.Properties("objectSID")(0), 0)
+                        ADSI_SID = UserSid.ToString()
 
                         ADSI_User = strADUserIdentity
                         Try
                             ' Translate throws when the SID cannot be mapped to an account. The
                             ' placeholder set just above then stays as the user name.
-                            ADSI_User = New SecurityIdentifier(ADSI_SID_Raw.ToString()).Translate(GetType(NTAccount)).ToString()
+                            ADSI_User = UserSid.Translate(GetType(NTAccount)).ToString()
                         Catch ex As Exception
                         End Try
 
@@ -391,16 +390,16 @@ Public Class TPUsers
                     ' after the user was disabled.
                     If ADSI_ISLicBlocked Or ADSI_IsTPEnabled Or ADSI_IsTPMPEnabled Then Licenses.LicUsedCount += 1
 
-                    TPUserList.Add(New TPUser(CollectionCount, ADSI_ObjectPath, ADSI_User, ADSI_DisplayName, ADSI_SID, ADSI_EnabledDate, ADSI_EnabledDateTime, ADSI_LicReleaseDate, ADSI_IsTPEnabled, ADSI_IsTPMPEnabled, ADSI_ISLicBlocked, ADSI_IsUserRemoved, ADSI_UserStatus, ListGroup))
+                    TPUserList.Add(New TPUser(EntryIndex, ADSI_ObjectPath, ADSI_User, ADSI_DisplayName, ADSI_SID, ADSI_EnabledDate, ADSI_EnabledDateTime, ADSI_LicReleaseDate, ADSI_IsTPEnabled, ADSI_IsTPMPEnabled, ADSI_ISLicBlocked, ADSI_IsUserRemoved, ADSI_UserStatus, ListGroup))
 
                     ' The index runs from 0 to Count-1, so the division stays below 100 percent.
                     ' Example: 200 users, index 198 gives 99.
-                    Percent = (CollectionCount / CDbl(ResultCollection.Count)) * 100
+                    Percent = (EntryIndex / ResultCollection.Count) * 100
 
                     ' CInt rounds half to even, so the last entry can round up to 100. Example:
                     ' index 199 of 200 gives 99.5, which becomes 100, and ProgressChanged then
                     ' takes its final-report branch.
-                    BgWorker_GetTPUsers.ReportProgress(CInt(Percent), CollectionCount)
+                    BgWorker_GetTPUsers.ReportProgress(CInt(Percent), EntryIndex)
 
                 Next
 
@@ -445,10 +444,9 @@ Public Class TPUsers
         Try
             LV_LicUsers.Items.Clear()
             Dim DSCount As Integer = 0
-            Dim counter As Integer = 100 'max 100 query response items
-            Dim CountInc As Integer = 0
-            Dim Usercounter As Integer = 0
-            Dim ItemCountInc As Integer = 0
+            Dim ItemsPerPage As Integer = 100 'max 100 query response items
+            Dim DisplayedCount As Integer = 0
+            Dim MatchCount As Integer = 0
 
             Dim PatternSearch As Regex = Nothing
             TB_Search.BackColor = Color.White
@@ -469,8 +467,6 @@ Public Class TPUsers
 
                 For Each TempTPUser As TPUser In TPUserList
 
-                    Usercounter += 1
-
                     ' IsFiltered only decides whether TPUserFilter is applied. The three
                     ' checkboxes are applied in any case, before the page range, so a hidden user
                     ' takes no place on a page and no count.
@@ -482,7 +478,7 @@ Public Class TPUsers
                     ' 100 rows per page. A matching user is shown only after 100 × (PageCurrent −
                     ' 1) matches have been passed and while fewer than 100 rows are on the page.
                     ' Example: page 3 skips the first 200 matches and shows the next 100.
-                    If CountInc < counter And ItemCountInc >= counter * (PageCurrent - 1) Then
+                    If DisplayedCount < ItemsPerPage And MatchCount >= ItemsPerPage * (PageCurrent - 1) Then
                         Dim LVUserAccount As String = TempTPUser.ADSI_User
                         Dim LVUsersid As String = TempTPUser.ADSI_SID
                         Dim itm As New ListViewItem
@@ -575,7 +571,7 @@ Public Class TPUsers
                         ' users up by it.
                         itm.Tag = TempTPUser.ADSI_ObjectID
                         LV_LicUsers.Items.Add(itm)
-                        CountInc += 1
+                        DisplayedCount += 1
                     End If
 
                     ' A removed user counts as removed whether or not its license is still blocked, as
@@ -588,7 +584,7 @@ Public Class TPUsers
                         UsersEnabledCount += 1
                     End If
 
-                    ItemCountInc += 1
+                    MatchCount += 1
                     DSCount += 1
 
                 Next
@@ -607,11 +603,11 @@ Public Class TPUsers
             ' ****************************************************************************
             '       PAGINATION
             ' ****************************************************************************
-            PageCount = Math.Ceiling(CDec(ItemCountInc) / counter) / Decimal.One ' round up to whole pages
+            PageCount = Math.Ceiling(CDec(MatchCount) / ItemsPerPage) ' round up to whole pages
             If PageCount = 0 Then PageCount = 1
             Label_Page.Text = "Page " & PageCurrent & " of " & PageCount
 
-            Call UpdateLicenseUsage(CountInc, ItemCountInc, counter) ' update number of overall items
+            Call UpdateLicenseUsage(DisplayedCount, MatchCount, ItemsPerPage) ' update number of overall items
 
             If IsFiltered Then
                 StatusLabelOverallItems &= " (filtered)"
@@ -662,7 +658,7 @@ Public Class TPUsers
 
             ' Users are found through the tag rather than the row position, because rows are
             ' rebuilt on every page change, filter and sort.
-            Dim TempUser As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.Equals(Me.LV_LicUsers.SelectedItems(0).Tag))
+            Dim TempUser As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.Equals(Me.LV_LicUsers.SelectedItems(0).Tag))
 
             If TempUser.ADSI_IsTPEnabled Then
                 TSMEnableSelectedUsers.Enabled = False
@@ -696,7 +692,7 @@ Public Class TPUsers
             ' With several rows selected, an action is enabled if any one selected user qualifies.
             ' The handlers then skip users that do not.
             For Each item As ListViewItem In Me.LV_LicUsers.SelectedItems
-                Dim TempUser As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.Equals(item.Tag))
+                Dim TempUser As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.Equals(item.Tag))
                 If TempUser.ADSI_IsTPEnabled Then TSMDisableSelectedUsers.Enabled = True
                 If Not TempUser.ADSI_IsTPEnabled Then TSMEnableSelectedUsers.Enabled = True
                 If Not TempUser.ADSI_ISLicBlocked Then TSMLicRemoveUser.Enabled = True
@@ -715,7 +711,7 @@ Public Class TPUsers
             For Each item As ListViewItem In Me.LV_LicUsers.SelectedItems
 
                 Dim TPUserTag As Integer = item.Tag
-                Dim result As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
+                Dim result As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
                 Dim ADSearcher As New DirectorySearcher
                 ADSearcher.SearchRoot = New DirectoryEntry(result.ADSI_ObjectPath)
                 ADSearcher.PropertiesToLoad.Add("dalroto-tpuserenabled")
@@ -790,7 +786,7 @@ Public Class TPUsers
 
     End Sub
 
-    Private Sub DisableSelectedUsersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSMDisableSelectedUsers.Click
+    Private Sub TSMDisableSelectedUsers_Click(sender As Object, e As EventArgs) Handles TSMDisableSelectedUsers.Click
 
 
         Try
@@ -802,7 +798,7 @@ Public Class TPUsers
                 Try
 
                     Dim TPUserTag As Integer = item.Tag
-                    Dim result As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
+                    Dim result As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
                     Dim ADSearcher As New DirectorySearcher
                     ADSearcher.SearchRoot = New DirectoryEntry(result.ADSI_ObjectPath)
                     ADSearcher.PropertiesToLoad.Add("dalroto-tpuserenabled")
@@ -858,7 +854,7 @@ Public Class TPUsers
 
     End Sub
 
-    Private Sub btn_ReleaseAllLicenseBindings_Click(sender As Object, e As EventArgs) Handles btn_RemoveAllUsers.Click
+    Private Sub btn_RemoveAllUsers_Click(sender As Object, e As EventArgs) Handles btn_RemoveAllUsers.Click
 
         Try
 
@@ -900,7 +896,7 @@ Public Class TPUsers
             For Each item As ListViewItem In Me.LV_LicUsers.SelectedItems
 
                 Dim TPUserTag As String = item.Tag
-                Dim result As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
+                Dim result As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.ToString.Equals(TPUserTag))
                 Call LicRemoveUser(TPUserTag, result, item)
 
             Next
@@ -931,7 +927,7 @@ Public Class TPUsers
                 ADSearcher.SearchRoot.DeleteTree()
                 If selectedItem IsNot Nothing Then LV_LicUsers.Items.Remove(selectedItem)
 
-                TPUserList.RemoveAll(Function(column) column.ADSI_ObjectID.ToString.Equals(ID))
+                TPUserList.RemoveAll(Function(User) User.ADSI_ObjectID.ToString.Equals(ID))
                 ' Only enabled users get this far, so the enabled count is the one that drops.
                 UsersEnabledCount -= 1
             Else
@@ -986,7 +982,7 @@ Public Class TPUsers
             For Each item As ListViewItem In Me.LV_LicUsers.SelectedItems
 
                 Dim TPUserTag As Integer = item.Tag
-                Dim result As TPUser = TPUserList.Find(Function(column) column.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
+                Dim result As TPUser = TPUserList.Find(Function(User) User.ADSI_ObjectID.ToString.Equals(TPUserTag.ToString))
                 Call RecoverUsers(result.ADSI_ObjectID, result, item)
 
             Next
@@ -1125,7 +1121,7 @@ Public Class TPUsers
 
     End Sub
 
-    Private Sub ExportUserListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TSM_ExportUserList.Click
+    Private Sub TSM_ExportUserList_Click(sender As Object, e As EventArgs) Handles TSM_ExportUserList.Click
         TPUsersReport.Show()
     End Sub
 
@@ -1173,7 +1169,7 @@ Public Class TPUsers
 
     End Sub
 
-    Private Sub TB_Search_KeyPress(sender As Object, e As EventArgs) Handles TB_Search.Enter
+    Private Sub TB_Search_Enter(sender As Object, e As EventArgs) Handles TB_Search.Enter
         ' Emulates placeholder text on Enter and Leave. Setting Text here also raises TextChanged,
         ' which starts the search timer.
         If Me.TB_Search.Text = LicUsersDefaultSearchText Then
@@ -1182,7 +1178,7 @@ Public Class TPUsers
         End If
     End Sub
 
-    Private Sub TB_Search_MouseUp(sender As Object, e As EventArgs) Handles TB_Search.Leave
+    Private Sub TB_Search_Leave(sender As Object, e As EventArgs) Handles TB_Search.Leave
         If Me.TB_Search.Text = "" Then
             Me.TB_Search.Text = LicUsersDefaultSearchText
             TB_Search.ForeColor = Color.DimGray
@@ -1204,7 +1200,7 @@ Public Class TPUsers
         TypeTimer.Start()
     End Sub
 
-    Private Sub MyTimer_Elapsed(sender As Object, e As ElapsedEventArgs) Handles TypeTimer.Elapsed
+    Private Sub TypeTimer_Elapsed(sender As Object, e As ElapsedEventArgs) Handles TypeTimer.Elapsed
         If Me.InvokeRequired Then
             ' // We're not in the UI thread, so we need to call Invoke
             Me.Invoke(New BeginSearchDelegate(AddressOf BeginSearch))
@@ -1308,7 +1304,7 @@ Public Class TPUsers
     End Sub
 
     ' for background worker to cancel task (if user closes the window)
-    Private Sub FormClosed_Event(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub TPUsers_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' The first close request only sets the flag and, while the worker runs, cancels the
         ' close. RunWorkerCompleted then closes the form.
         If RequestForCloseForm = False Then

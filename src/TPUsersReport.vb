@@ -1,6 +1,5 @@
 Public Class TPUsersReport
-    Dim PathToImage As String
-    Private Sub btn_SaveUserListLoad(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub TPUsersReport_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' When no logo has been chosen yet, the about box logo is used, so CustomLogo is never
         ' Nothing when its size is read below.
         If CreateUserListReport.CustomLogo Is Nothing Then
@@ -18,14 +17,13 @@ Public Class TPUsersReport
         End If
     End Sub
     Private Sub btn_SaveUserList_Click(sender As Object, e As EventArgs) Handles btn_SaveUserList.Click
-        Dim SaveFilePath As String = Nothing
-        Dim ExportUsertoMHT As Boolean
-        Dim ShowUsers As Boolean
-        Dim SelectedIndex As Integer
+        Dim ExportFilteredUsers As Boolean
+        Dim ShowUserNames As Boolean
+        Dim FileType As Integer
         SaveFileDialog.FileName = "UserExport" & " " & "- " & "(Date_" & Date.Today.Month & "-" & Date.Today.Day & "-" & Date.Today.Year & "__Time_" & Date.Now.Hour & "_" & Date.Now.Minute & "_" & Date.Now.Second & ")"
         If SaveFileDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' FilterIndex is 1-based: 1 is the .mht report, 2 is CSV.
-            SelectedIndex = SaveFileDialog.FilterIndex
+            FileType = SaveFileDialog.FilterIndex
             TPUsers.TSM_Refresh.Enabled = False
             TPUsers.TSM_ExportUserList.Enabled = False
             TPUsers.TS_ProgressBar.Visible = True
@@ -34,22 +32,20 @@ Public Class TPUsersReport
             TPUsers.Label_FetchingUsers.Text = "Creating user report, please wait..."
             ' Lets the status label repaint before the report build blocks the UI thread.
             Application.DoEvents()
-            SaveFilePath = SaveFileDialog.FileName
+            Dim SaveFilePath As String = SaveFileDialog.FileName
             If rbtn_FilteredUsers.Checked = True Then
-                ExportUsertoMHT = True
+                ExportFilteredUsers = True
             Else
-                ExportUsertoMHT = False
+                ExportFilteredUsers = False
             End If
             If rbtn_ShowUserNames.Checked = True Then
-                ShowUsers = True
+                ShowUserNames = True
             Else
-                ShowUsers = False
+                ShowUserNames = False
             End If
             ' The dialog closes before the report is built, so progress shows only on TPUsers.
             Me.Close()
-            ' ExportUsertoMHT carries the filtered-users choice; the file format goes as
-            ' SelectedIndex.
-            CreateUserListReport.CreateUserListReportInvoke(ExportUsertoMHT, ShowUsers, SelectedIndex, SaveFilePath)
+            CreateUserListReport.CreateUserListReportInvoke(ExportFilteredUsers, ShowUserNames, FileType, SaveFilePath)
             TPUsers.TSM_Refresh.Enabled = True
             TPUsers.TSM_ExportUserList.Enabled = True
             TPUsers.TS_ProgressBar.Visible = False
