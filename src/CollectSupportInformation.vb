@@ -10,7 +10,7 @@ Imports System.IO.Compression
 Public Class CollectSupportInformation
     Private Zip As FileStream
     Private Archive As ZipArchive
-    Private Filename, ZipName, ReportName, ReportPath As String
+    Private Filename, ZipName, ReportName As String
     ''' <summary>
     ''' Set once the event log export is in the ZIP, so its check mark shows only then.
     ''' </summary>
@@ -184,7 +184,6 @@ Public Class CollectSupportInformation
     End Sub
 
     Private Sub BackgroundWorker_Collect_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker_Collect.RunWorkerCompleted
-        Dim newpath As String
 
         SaveFileDialog.FileName = Filename
 
@@ -192,8 +191,7 @@ Public Class CollectSupportInformation
         If e.Error IsNot Nothing Then
             MsgBox("Error: " & e.Error.GetBaseException().Message, vbCritical)
         ElseIf (SaveFileDialog.ShowDialog = DialogResult.OK) Then
-            newpath = SaveFileDialog.FileName
-            FileCopy(My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ZipName, newpath)
+            FileCopy(My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ZipName, SaveFileDialog.FileName)
         End If
         Try
             If ((CB_TPDUReport.Checked) AndAlso IO.File.Exists(My.Computer.FileSystem.SpecialDirectories.Temp & "\" & ReportName)) Then

@@ -29,14 +29,12 @@ Module CreateReport
     ''' </summary>
     Sub CreateTPDUReport(ByVal Path As String)
 
-        Dim hashtable_serial As New Hashtable
-        hashtable_serial.Clear()
         Dim EZPColor As String
         Dim EZPColor2 As String
         Dim EZPColor3 As String
 
         ' Teal is used when any of the three ezeep components is installed and orange otherwise.
-        ' The same test gates the ezeep section at 302.
+        ' The same test gates the ezeep section below.
         If IsEZPPrintAppInstalled Or IsEZPConnectorInstalled Or IsEZPConnectorPSInstalled Then
             ' EZPColor keeps the "3D" prefix because it is placed right after "color=" in encoded
             ' HTML: "color=" & "3D129CC2" decodes to color=129CC2. EZPColor2 and EZPColor3 go into
@@ -50,15 +48,15 @@ Module CreateReport
             EZPColor3 = "#FFC477"
         End If
 
-        ' hotfix_group is shared by every grouped section and is never reset between them. Each
+        ' current_group is shared by every grouped section and is never reset between them. Each
         ' section therefore starts with whatever group name the previous section stored last.
-        Dim hotfix_group As String = Nothing
+        Dim current_group As String = Nothing
 
         Dim mimeheader As String = Nothing
 
         Dim body As String = Nothing
 
-        ' Every "=" in the HTML is written as "=3D" because the header at 117 declares the HTML
+        ' Every "=" in the HTML is written as "=3D" because the MIME header declares the HTML
         ' part quoted-printable, where "=" starts an escape. New markup must follow the same rule,
         ' or the reader will misdecode the two characters after a bare "=".
         Dim MainTableHeadFont As String = "<div class=3Dtable><table cellspacing=3D0 cellpadding=3D3><th align=3Dleft><font color=" & EZPColor & "><h4>"
@@ -137,7 +135,7 @@ Module CreateReport
 
         ' Each part delimiter is the boundary parameter with "--" in front. That is why the
         ' separator lines carry two more dashes than the quoted boundary, and the last delimiter
-        ' at 614 also ends in "--". Changing the boundary means changing all of these together.
+        ' also ends in "--". Changing the boundary means changing all of these together.
         Try
             'MIMEHeader
             mimeheader = mimeheader & "MIME-Version: 1.0" + vbNewLine +
@@ -232,12 +230,12 @@ Module CreateReport
                 ' When the list is grouped, only the first item's group title is written.
                 ' Otherwise the column headers are written in its place.
                 If Form1.LV_Hotfixes.Groups.Count > 0 Then
-                    If hotfix_group IsNot Form1.LV_Hotfixes.Items(0).Group.ToString Then
-                        hotfix_group = Form1.LV_Hotfixes.Items(0).Group.ToString
-                        If hotfix_group IsNot Form1.LV_Hotfixes.Items(0).Group.ToString Then
+                    If current_group IsNot Form1.LV_Hotfixes.Items(0).Group.ToString Then
+                        current_group = Form1.LV_Hotfixes.Items(0).Group.ToString
+                        If current_group IsNot Form1.LV_Hotfixes.Items(0).Group.ToString Then
                             body = body & "<td><br></td>" + vbNewLine
                         End If
-                        body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & hotfix_group & "</font><hr></td></tr>"
+                        body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & current_group & "</font><hr></td></tr>"
                     End If
                 Else
                     For i As Integer = 0 To Form1.LV_Hotfixes.Columns.Count - 1
@@ -431,12 +429,12 @@ Module CreateReport
 
                     body = body & "<table cellspacing=3D0 cellpadding=3D3>" + vbNewLine
                     For g As Integer = 0 To Form1.LV_Licenses.Items.Count - 1
-                        If hotfix_group IsNot Form1.LV_Licenses.Items(g).Group.ToString Then
-                            hotfix_group = Form1.LV_Licenses.Items(g).Group.ToString
-                            If hotfix_group IsNot Form1.LV_Licenses.Items(0).Group.ToString Then
+                        If current_group IsNot Form1.LV_Licenses.Items(g).Group.ToString Then
+                            current_group = Form1.LV_Licenses.Items(g).Group.ToString
+                            If current_group IsNot Form1.LV_Licenses.Items(0).Group.ToString Then
                                 body = body & "<td><br></td>" + vbNewLine
                             End If
-                            body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & hotfix_group & "</font><hr></td></tr>"
+                            body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & current_group & "</font><hr></td></tr>"
 
                             body = body & "<tr class=3Dcolumn>"
                             For h As Integer = 0 To Form1.LV_Licenses.Columns.Count - 1
@@ -514,12 +512,12 @@ Module CreateReport
 
                 If Form1.LV_Version.Items.Count > 0 Then
                     For i As Integer = 0 To Form1.LV_Version.Items.Count - 1
-                        If hotfix_group IsNot Form1.LV_Version.Items(i).Group.ToString Then
-                            hotfix_group = Form1.LV_Version.Items(i).Group.ToString
-                            If hotfix_group IsNot Form1.LV_Version.Items(0).Group.ToString Then
+                        If current_group IsNot Form1.LV_Version.Items(i).Group.ToString Then
+                            current_group = Form1.LV_Version.Items(i).Group.ToString
+                            If current_group IsNot Form1.LV_Version.Items(0).Group.ToString Then
                                 body = body & "<td><br></td>" + vbNewLine
                             End If
-                            body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & hotfix_group & "</font><hr></td></tr>"
+                            body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & current_group & "</font><hr></td></tr>"
 
                             body = body & "<tr class=3Dcolumn>"
                             For h As Integer = 0 To Form1.LV_Version.Columns.Count - 1
@@ -558,36 +556,36 @@ Module CreateReport
                     ' scanned and only items in that group are written, so a group with no items
                     ' still gets its title and header row.
                     For i As Integer = 0 To Form1.LV_Logging.Groups.Count - 1
-                        hotfix_group = Form1.LV_Logging.Groups.Item(i).ToString
-                        If hotfix_group IsNot Form1.LV_Logging.Groups.Item(0).ToString Then
+                        current_group = Form1.LV_Logging.Groups.Item(i).ToString
+                        If current_group IsNot Form1.LV_Logging.Groups.Item(0).ToString Then
                             body = body & "<td><br></td>" + vbNewLine
                         End If
-                        body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & hotfix_group & "</font><hr></td></tr>"
+                        body = body & "<tr><td><font face=3DArial size=18 color=3DGrey>" & current_group & "</font><hr></td></tr>"
 
                         body = body & "<tr class=3Dcolumn>"
                         ' Column 0 is left out of both the header and the rows. k also starts at 1
-                        ' at 505, so headers and cells stay aligned.
+                        ' below, so headers and cells stay aligned.
                         For h As Integer = 1 To Form1.LV_Logging.Columns.Count - 1
                             body = body & "<td><p class=3Dindent><font color=3DGrey><i>" & Form1.LV_Logging.Columns(h).Text & "</i></font></p></td>"
                         Next
                         body = body & "</tr>"
 
                         For j As Integer = 0 To Form1.LV_Logging.Items.Count - 1
-                            If Form1.LV_Logging.Items(j).Group.ToString = hotfix_group Then
+                            If Form1.LV_Logging.Items(j).Group.ToString = current_group Then
                                 body = body + "<tr>"
 
                                 For k As Integer = 1 To Form1.LV_Logging.Columns.Count - 1
-                                    Dim HotfixButton1 As String
+                                    Dim CellFont As String
 
                                     ' In the first group, column 1 takes the theme colour. Column
                                     ' 2 is green when it reads "Enabled", and everything else is
                                     ' grey.
                                     If k = 1 And i = 0 Then
-                                        HotfixButton1 = "<font color=" & EZPColor & ">"
+                                        CellFont = "<font color=" & EZPColor & ">"
                                     ElseIf k = 2 And Form1.LV_Logging.Items(j).SubItems(2).Text = "Enabled" Then
-                                        HotfixButton1 = "<font color=3D458B00>"
+                                        CellFont = "<font color=3D458B00>"
                                     Else
-                                        HotfixButton1 = "<font color=3D696969>"
+                                        CellFont = "<font color=3D696969>"
                                     End If
 
                                     ' Only rows with more than three subitems have a status
@@ -596,14 +594,14 @@ Module CreateReport
                                     ' For, so SubItems(3) is never read for them.
                                     If Form1.LV_Logging.Items(j).SubItems.Count > 3 Then
                                         If k = 3 And Form1.LV_Logging.Items(j).SubItems(3).BackColor = Color.Gold Then
-                                            HotfixButton1 = "<font color=3DGold>"
+                                            CellFont = "<font color=3DGold>"
                                         ElseIf k = 3 And Form1.LV_Logging.Items(j).SubItems(3).BackColor = Color.Red Then
-                                            HotfixButton1 = "<font color=3DRed>"
+                                            CellFont = "<font color=3DRed>"
                                         End If
                                     ElseIf k = 3 And Form1.LV_Logging.Items(j).SubItems.Count < 4 Then
                                         Continue For
                                     End If
-                                    body = body & "<td><p class=3Dindent>" & HotfixButton1 & Form1.LV_Logging.Items(j).SubItems(k).Text & "</font></p></td>"
+                                    body = body & "<td><p class=3Dindent>" & CellFont & Form1.LV_Logging.Items(j).SubItems(k).Text & "</font></p></td>"
                                 Next
                                 body = body + "</tr>"
                             End If

@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 
 Module VersionInfo
 
-    Private System32Dir As Array
+    Private System32Files As Array
     Private FileVer As System.Diagnostics.FileVersionInfo
     Private FileInfo As System.IO.FileInfo
 
@@ -21,7 +21,7 @@ Module VersionInfo
     Public SYSTEMDRIVE As String
     Public SYSTEMROOT As String
 
-    Private TPDir As Array
+    Private TPFiles As Array
 
     ''' <summary>
     ''' Win32 call that turns off WOW64 file system redirection for the calling thread. OldValue
@@ -157,8 +157,8 @@ Module VersionInfo
                     Dim TPACDir() As String = {ALLUSERSPROFILE & "\DalroTo\TPAutoConnect\", APPDATA & "\DalroTo\TPAutoConnect\", Path.GetDirectoryName(ConnectionString), Path.GetDirectoryName(UserConnectionString)}
                     While I <= UBound(TPACDir)
                         If My.Computer.FileSystem.DirectoryExists(TPACDir(I)) = True Then 'Check if directory exists
-                            TPDir = getFiles(TPACDir(I), "TPAC*", IO.SearchOption.TopDirectoryOnly)
-                            For Each foundfile As String In TPDir
+                            TPFiles = getFiles(TPACDir(I), "TPAC*", IO.SearchOption.TopDirectoryOnly)
+                            For Each foundfile As String In TPFiles
                                 ' The file name comes from "TPAC*" in the top folder, so this only
                                 ' drops names without a dot.
                                 If filter_TPModule.IsMatch(foundfile) Then
@@ -190,8 +190,8 @@ Module VersionInfo
             Form1.LV_Version.Groups.Add(LVGroup1)
             While I <= UBound(TPDirPath)
                 If My.Computer.FileSystem.DirectoryExists(TPDirPath(I)) = True Then 'Check if directory exists
-                    TPDir = IO.Directory.GetFiles(TPDirPath(I), "*", IO.SearchOption.AllDirectories)
-                    GetTPFilesCustom(TPDir, LVGroup1, UTC)
+                    TPFiles = IO.Directory.GetFiles(TPDirPath(I), "*", IO.SearchOption.AllDirectories)
+                    GetTPFilesCustom(TPFiles, LVGroup1, UTC)
                 End If
                 I += 1
             End While
@@ -212,8 +212,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup2)
                 While I <= UBound(TPDirPath1)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath1(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath1(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup2, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath1(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup2, UTC)
                     End If
                     I += 1
                 End While
@@ -227,8 +227,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup3)
                 While I <= UBound(TPDirPath2)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath2(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath2(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup3, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath2(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup3, UTC)
                     End If
                     I += 1
                 End While
@@ -243,8 +243,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup4)
                 While I <= UBound(TPDirPath4)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath4(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath4(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup4, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath4(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup4, UTC)
                     End If
                     I += 1
                 End While
@@ -255,7 +255,7 @@ Module VersionInfo
             If (Software.IsTPEngineInstalled Or Software.IsTPConnectInstalled) = True Then
                 I = 0
                 Dim TPDirPath22() As String = {ProgramFiles & "\DalroTo Engine\", ProgramFiles & "\DalroTo RDP Engine\", ProgramFiles & "\DalroTo .print Engine\"}
-                Dim TPGL1 As String = Nothing
+                Dim GeneralLicenseSuffix As String = Nothing
                 Dim TPGLPath As String
                 If Architecture.AR = "64" Then
                     TPGLPath = SYSTEMROOT & "\Sysnative\"
@@ -264,15 +264,15 @@ Module VersionInfo
                 End If
                 If System.IO.File.Exists(TPGLPath & "TPGenLic.dll") Then
                     Dim FileVer1 As System.Diagnostics.FileVersionInfo = system.Diagnostics.FileVersionInfo.GetVersionInfo(TPGLPath & "TPGenLic.dll")
-                    TPGL1 = " - General License"
+                    GeneralLicenseSuffix = " - General License"
                     If FileVer1.LegalCopyright IsNot Nothing AndAlso filter_CopyRight.IsMatch(FileVer1.LegalCopyright) Then TPGL = True
                 End If
-                Dim LVGroup5 As ListViewGroup = New ListViewGroup("DalroTo Engine" & TPGL1)
+                Dim LVGroup5 As ListViewGroup = New ListViewGroup("DalroTo Engine" & GeneralLicenseSuffix)
                 Form1.LV_Version.Groups.Add(LVGroup5)
                 While I <= UBound(TPDirPath22)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath22(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath22(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup5, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath22(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup5, UTC)
                     End If
                     I += 1
                 End While
@@ -288,8 +288,8 @@ Module VersionInfo
                 While I <= UBound(TPDirPath3)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath3(I)) = True Then 'Check if directory exists
                         ' Only the top folder is listed here; subfolders are not searched.
-                        TPDir = IO.Directory.GetFiles(TPDirPath3(I))
-                        GetTPFilesCustom(TPDir, LVGroup6, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath3(I))
+                        GetTPFilesCustom(TPFiles, LVGroup6, UTC)
                     End If
                     I += 1
                 End While
@@ -304,8 +304,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup13)
                 While I <= UBound(TPDirPath13)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath13(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup13, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup13, UTC)
                     End If
                     I += 1
                 End While
@@ -320,8 +320,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup13)
                 While I <= UBound(TPDirPath13)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath13(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup13, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup13, UTC)
                     End If
                     I += 1
                 End While
@@ -336,8 +336,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup14)
                 While I <= UBound(TPDirPath14)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath14(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath14(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup14, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath14(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup14, UTC)
                     End If
                     I += 1
                 End While
@@ -358,8 +358,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup8)
                 While I <= UBound(TPDirPath8)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath8(I)) = True Then 'Check if directory exists
-                        TPDir = getFiles(TPDirPath8(I), "TP*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup8, UTC)
+                        TPFiles = getFiles(TPDirPath8(I), "TP*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup8, UTC)
                     End If
                     I += 1
                 End While
@@ -369,17 +369,17 @@ Module VersionInfo
             If Software.IsHISSvcInstalled = True Then
                 ' If Software.pathTPLPDSrv is Nothing or empty, GetFileInfo throws and the outer
                 ' Catch stops the run.
-                Dim Srv As String = My.Computer.FileSystem.GetFileInfo(Software.pathTPLPDSrv).DirectoryName
+                Dim TPLPDSrvDir As String = My.Computer.FileSystem.GetFileInfo(Software.pathTPLPDSrv).DirectoryName
                 I = 0
-                Dim TPDirPath9() As String = {Srv}
+                Dim TPDirPath9() As String = {TPLPDSrvDir}
                 Dim LVGroup9 As ListViewGroup = New ListViewGroup("Host Integration Service")
                 Form1.LV_Version.Groups.Add(LVGroup9)
                 While I <= UBound(TPDirPath9)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath9(I)) = True Then 'Check if directory exists
                         ' Only the TPLPDSrv files in that folder are listed, not the rest of the
                         ' service directory.
-                        TPDir = IO.Directory.GetFiles(TPDirPath9(I), "TPLPDSrv*", IO.SearchOption.TopDirectoryOnly)
-                        GetTPFilesCustom(TPDir, LVGroup9, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath9(I), "TPLPDSrv*", IO.SearchOption.TopDirectoryOnly)
+                        GetTPFilesCustom(TPFiles, LVGroup9, UTC)
                     End If
                     I += 1
                 End While
@@ -393,8 +393,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup7)
                 While I <= UBound(TPDirPath7)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath7(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath7(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup7, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath7(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup7, UTC)
                     End If
                     I += 1
                 End While
@@ -402,15 +402,15 @@ Module VersionInfo
             End If
 
             'DalroTo Management Center
-            If Software.IsTPMCINstalled = True Then
+            If Software.IsTPMCInstalled = True Then
                 I = 0
                 Dim TPDirPath10() As String = {ProgramFiles & "\DalroTo Management Center\"}
                 Dim LVGroup10 As ListViewGroup = New ListViewGroup("DalroTo Management Center")
                 Form1.LV_Version.Groups.Add(LVGroup10)
                 While I <= UBound(TPDirPath10)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath10(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath10(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup10, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath10(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup10, UTC)
                     End If
                     I += 1
                 End While
@@ -424,8 +424,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup11)
                 While I <= UBound(TPDirPath11)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath11(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath11(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup11, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath11(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup11, UTC)
                     End If
                     I += 1
                 End While
@@ -440,13 +440,13 @@ Module VersionInfo
                 Try
                     While I <= UBound(TPDirPath12)
                         If My.Computer.FileSystem.DirectoryExists(TPDirPath12(I)) = True Then 'Check if directory exists
-                            TPDir = getFiles(TPDirPath12(I), "*", IO.SearchOption.AllDirectories)
-                            GetTPFilesCustom(TPDir, LVGroup12, UTC)
+                            TPFiles = getFiles(TPDirPath12(I), "*", IO.SearchOption.AllDirectories)
+                            GetTPFilesCustom(TPFiles, LVGroup12, UTC)
                         End If
 
                         If My.Computer.FileSystem.DirectoryExists(TPDirPath12(I)) = True Then 'Check if directory exists
-                            TPDir = getFiles(TPDirPath12(I), "DalroTo*", IO.SearchOption.AllDirectories)
-                            For Each foundfile As String In TPDir
+                            TPFiles = getFiles(TPDirPath12(I), "DalroTo*", IO.SearchOption.AllDirectories)
+                            For Each foundfile As String In TPFiles
                                 If filter_TPGPO.IsMatch(foundfile) Then
                                     FileVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(foundfile)
                                     FileInfo = My.Computer.FileSystem.GetFileInfo(foundfile)
@@ -482,8 +482,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup12)
                 While I <= UBound(TPDirPath12)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath12(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath12(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup12, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath12(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup12, UTC)
                     End If
                     I += 1
                 End While
@@ -497,8 +497,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup13)
                 While I <= UBound(TPDirPath13)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath13(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup13, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup13, UTC)
                     End If
                     I += 1
                 End While
@@ -512,8 +512,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup13)
                 While I <= UBound(TPDirPath13)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath13(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup13, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath13(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup13, UTC)
                     End If
                     I += 1
                 End While
@@ -534,8 +534,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup15)
                 While I <= UBound(TPDirPath15)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath15(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath15(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup15, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath15(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup15, UTC)
                     End If
                     I += 1
                 End While
@@ -549,8 +549,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup16)
                 While I <= UBound(TPDirPath16)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath16(I)) = True Then 'Check if directory exists
-                        TPDir = IO.Directory.GetFiles(TPDirPath16(I), "*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup16, UTC)
+                        TPFiles = IO.Directory.GetFiles(TPDirPath16(I), "*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup16, UTC)
                     End If
                     I += 1
                 End While
@@ -568,8 +568,8 @@ Module VersionInfo
             ' are searched, whatever the system architecture.
             For Each TPOGVerPath In TPDirPath5
                 If My.Computer.FileSystem.DirectoryExists(TPOGVerPath) = True Then 'Check if directory exists
-                    TPDir = getFiles(TPOGVerPath, "TP*", IO.SearchOption.AllDirectories)
-                    For Each foundfile As String In TPDir
+                    TPFiles = getFiles(TPOGVerPath, "TP*", IO.SearchOption.AllDirectories)
+                    For Each foundfile As String In TPFiles
                         If filter_TPModule.IsMatch(foundfile) Then
                             FileVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(foundfile)
                             FileInfo = My.Computer.FileSystem.GetFileInfo(foundfile)
@@ -599,8 +599,8 @@ Module VersionInfo
                 Form1.LV_Version.Groups.Add(LVGroup17)
                 While I <= UBound(TPDirPath6)
                     If My.Computer.FileSystem.DirectoryExists(TPDirPath6(I)) = True Then 'Check if directory exists
-                        TPDir = getFiles(TPDirPath6(I), "TP*|CC*", IO.SearchOption.AllDirectories)
-                        GetTPFilesCustom(TPDir, LVGroup17, UTC)
+                        TPFiles = getFiles(TPDirPath6(I), "TP*|CC*", IO.SearchOption.AllDirectories)
+                        GetTPFilesCustom(TPFiles, LVGroup17, UTC)
                     End If
                     I += 1
                 End While
@@ -614,10 +614,10 @@ Module VersionInfo
     End Sub
 
     ''' <summary>
-    ''' Adds one row to the parallel lists for each qualifying file in TPDir, all under LVGroup.
+    ''' Adds one row to the parallel lists for each qualifying file in TPFiles, all under LVGroup.
     ''' </summary>
-    Private Sub GetTPFilesCustom(ByVal TPDir As Array, ByVal LVGroup As ListViewGroup, ByVal UTC As Integer)
-            For Each foundfile As String In TPDir
+    Private Sub GetTPFilesCustom(ByVal TPFiles As Array, ByVal LVGroup As ListViewGroup, ByVal UTC As Integer)
+            For Each foundfile As String In TPFiles
 
                 Dim FileVer As System.Diagnostics.FileVersionInfo = system.Diagnostics.FileVersionInfo.GetVersionInfo(foundfile)
                 Dim FileInfo As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(foundfile)
@@ -662,19 +662,19 @@ Module VersionInfo
                 ' On version 5.2 the Sysnative alias is not used. Instead WOW64 file system
                 ' redirection is turned off for this thread, and System32 is listed directly.
                 DisableWow64Redirection(OldWow64Value)
-                System32Dir = getFiles(SYSTEMROOT & "\System32", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
+                System32Files = getFiles(SYSTEMROOT & "\System32", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
             Else
-                System32Dir = getFiles(SYSTEMROOT & "\Sysnative", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
+                System32Files = getFiles(SYSTEMROOT & "\Sysnative", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
             End If
         Else
-            System32Dir = getFiles(SYSTEMROOT & "\System32", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
+            System32Files = getFiles(SYSTEMROOT & "\System32", "TP*.dll|Thin*.dll", IO.SearchOption.TopDirectoryOnly)
         End If
 
         ' Only the per-file loop is guarded. An exception from getFiles above goes to the caller's
         ' Catch, and a failure inside the loop keeps the rows already added and skips the
         ' remaining files.
         Try
-            For Each foundfile As String In System32Dir
+            For Each foundfile As String In System32Files
                 FileVer = System.Diagnostics.FileVersionInfo.GetVersionInfo(foundfile)
                 If (FileVer.LegalCopyright IsNot Nothing) AndAlso (filter_VMView.IsMatch(foundfile) Or filter_CopyRight.IsMatch(FileVer.LegalCopyright)) Then
                     FileInfo = My.Computer.FileSystem.GetFileInfo(foundfile)
