@@ -57,14 +57,9 @@ Namespace System.Management
 
     ''' <summary>One class read from its file: its property names and types, and its instances.</summary>
     Friend NotInheritable Class WmiClassData
-        Public ReadOnly Name As String
         Public ReadOnly PropertyNames As New List(Of String)
         Public ReadOnly PropertyTypes As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         Public ReadOnly Instances As New List(Of Dictionary(Of String, Object))
-
-        Public Sub New(name As String)
-            Me.Name = name
-        End Sub
 
         ''' <summary>The property name as the file spells it, or Nothing when the class has none such.</summary>
         Public Function CanonicalName(propertyName As String) As String
@@ -118,7 +113,7 @@ Namespace System.Management
         Public Shared Function LoadClass(namespaceFolder As String, className As String) As WmiClassData
             Dim file = FindChild(namespaceFolder, className & ".txt", False)
             If file Is Nothing Then Return Nothing
-            Return ParseClassFile(file, Path.GetFileNameWithoutExtension(file))
+            Return ParseClassFile(file)
         End Function
 
         Private Class RawLine
@@ -128,8 +123,8 @@ Namespace System.Management
             Public LineNumber As Integer
         End Class
 
-        Private Shared Function ParseClassFile(file As String, className As String) As WmiClassData
-            Dim data As New WmiClassData(className)
+        Private Shared Function ParseClassFile(file As String) As WmiClassData
+            Dim data As New WmiClassData()
             Dim blocks As New List(Of List(Of RawLine))
             Dim current As List(Of RawLine) = Nothing
             Dim lines = IO.File.ReadAllLines(file, Encoding.UTF8)

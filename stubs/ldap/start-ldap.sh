@@ -19,8 +19,8 @@
 #       time in GeneralizedTime, the clock value tagged Z as the program writes DateTime.Now; pipe
 #       it to ldapadd -x -H ldap://127.0.0.1:PORT to add entries to a running directory.
 #   start-ldap.sh --generate-users [COUNT]
-#       Prints the sample directory (COUNT users, default 120) with relative dates; users.ldif
-#       beside this script is its output.
+#       Prints the sample directory (COUNT users, default 120) with relative dates; the start
+#       command and tests/run.sh load it from the machine's users.ldif.
 set -euo pipefail
 
 HERE="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
